@@ -1,0 +1,32 @@
+using ETABSv1;
+
+namespace TalvoVo.LibrarySpace.Catalogs.Steel_HotRolled
+{
+    /// <summary>
+    /// Rectangular hollow section, read with the same call in all three APIs.
+    /// </summary>
+    public class Box : AbsClassProfileFrameSteel
+    {
+        private const string DynamicName = "P{0}*{1}*{2}";
+
+        public Box() { }
+
+        public override void ReadSection(ETABSv1.cPropFrame m_link, string m_name)
+        {
+            // GetTube fills depth, width, flange and web thickness; m_result keeps the getter's
+            // return code.
+            m_result = m_link.GetTube(m_name, ref m_FileName, ref m_MatProp, ref m_T3, ref m_T2, ref m_Tf, ref m_Tw, ref m_Color, ref m_Notes, ref m_GUID);
+        }
+
+        public override void ReadSection(SAP2000v1.cPropFrame m_link, string m_name)
+        {
+            m_result = m_link.GetTube(m_name, ref m_FileName, ref m_MatProp, ref m_T3, ref m_T2, ref m_Tf, ref m_Tw, ref m_Color, ref m_Notes, ref m_GUID);
+        }
+
+        public override void ReadSection(CSiBridge1.cPropFrame m_link, string m_name)
+        {
+            m_result = m_link.GetTube(m_name, ref m_FileName, ref m_MatProp, ref m_T3, ref m_T2, ref m_Tf, ref m_Tw, ref m_Color, ref m_Notes, ref m_GUID);
+        }
+
+    }
+}

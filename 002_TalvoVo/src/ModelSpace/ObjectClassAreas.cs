@@ -1,0 +1,81 @@
+using System;
+using System.Collections.Generic;
+using ETABSv1;
+using SAP2000v1;
+
+
+namespace TalvoVo.ModelSpace
+{
+    /// <summary>
+    /// Shell areas keyed by name. Corner coordinates come from the points collection passed in.
+    /// </summary>
+    public class ObjectClassAreas
+
+    {
+        private ObjectClassPoints MM_POINTS;
+        private ObjectClassPoints m_db_popoints;
+        private int n_names = 0; private string[] i_names;
+        private SortedDictionary<string, ObjectClassArea> sord_AREAS = new SortedDictionary<string, ObjectClassArea>();
+        private int callresult = -1;
+        /// <summary>
+        /// The points must be loaded first, because each area looks up its corner joints by name.
+        /// </summary>
+        public ObjectClassAreas(object m_link, ObjectClassPoints i_db_points)
+        {
+            this.m_db_popoints = i_db_points;
+
+            try
+            {
+                var ETA = m_link as ETABSv1.cAreaObj;
+                callresult = ETA.GetNameList(ref n_names, ref i_names);
+                // When there are no names, the loop is skipped and i_names may still be null.
+                if (n_names > 0)
+                {
+                    foreach (var po_name in i_names)
+                    {
+                        // Add throws on a duplicate name, and that moves on to the next product
+                        // branch. Entries added before the throw stay in the dictionary. An
+                        // exception raised by an area after its own try, while looking up corners,
+                        // also lands here.
+                        sord_AREAS.Add(po_name, new ObjectClassArea(ETA, po_name, m_db_popoints));
+                    }
+                }
+
+            }
+            catch (Exception)
+            {
+                try
+                {
+                    var SAP = m_link as SAP2000v1.cAreaObj;
+                    callresult = SAP.GetNameList(ref n_names, ref i_names);
+                    if (n_names > 0)
+                    {
+                        foreach (var po_name in i_names)
+                        {
+                            sord_AREAS.Add(po_name, new ObjectClassArea(SAP, po_name, m_db_popoints));
+                        }
+                    }
+                }
+                catch (Exception)
+                {
+                    try
+                    {
+                        var BRI = m_link as CSiBridge1.cAreaObj;
+                        callresult = BRI.GetNameList(ref n_names, ref i_names);
+                        if (n_names > 0)
+                        {
+                            foreach (var po_name in i_names)
+                            {
+                                sord_AREAS.Add(po_name, new ObjectClassArea(BRI, po_name, m_db_popoints));
+                            }
+                        }
+                    }
+                    catch (Exception)
+                    {
+                    }
+                }
+            }
+        }
+    }
+
+}
