@@ -49,7 +49,7 @@ namespace TalvoVo
             {
                 // Throws when no running copy is registered under this ProgID, which sends control
                 // to the catch that starts a new copy.
-                acadApplication = Marshal.GetActiveObject(progID);
+                acadApplication = new ETABSv1.Helper().GetObject(progID);
                 // To my knowledge...
                 // dynamic launches the GetType(), GetParameter(), 
                 // InvokeMember chain called DynamicMetaObjectBinder, 

@@ -167,55 +167,55 @@ namespace TalvoVo.LibrarySpace
             switch (this.FPT)
             {
                 case eFramePropType.I:
-                    mtemp0.Add(new Steel_HotRolled.ISection());
+                    mtemp0.Add(new Catalogs.Steel_HotRolled.ISection());
                     break;
                 case eFramePropType.Channel:
-                    mtemp0.Add(new Steel_HotRolled.Channel());
+                    mtemp0.Add(new Catalogs.Steel_HotRolled.Channel());
                     break;
                 case eFramePropType.T:
-                    mtemp0.Add(new Steel_HotRolled.Tee());
+                    mtemp0.Add(new Catalogs.Steel_HotRolled.Tee());
                     break;
                 case eFramePropType.Angle:
-                    mtemp0.Add(new Steel_HotRolled.Angle());
+                    mtemp0.Add(new Catalogs.Steel_HotRolled.Angle());
                     break;
                 // Double angles are handled with the Tee profile.
                 case eFramePropType.DblAngle:
-                    mtemp0.Add(new Steel_HotRolled.Tee());
+                    mtemp0.Add(new Catalogs.Steel_HotRolled.Tee());
                     break;
                 case eFramePropType.Box:
-                    mtemp0.Add(new Steel_HotRolled.Box());
+                    mtemp0.Add(new Catalogs.Steel_HotRolled.Box());
                     break;
                 case eFramePropType.Pipe:
-                    mtemp0.Add(new Steel_HotRolled.Pipe());
+                    mtemp0.Add(new Catalogs.Steel_HotRolled.Pipe());
                     break;
                 case eFramePropType.Rectangular:
                     // Rebar type 1 gives a column and 2 gives a beam. Any other value leaves the
                     // list empty.
                     if (MMM_reBARtYPE == 1)
                     {
-                        mtemp0.Add(new Concrete_CIP.ClassRectangularColumn());
+                        mtemp0.Add(new Catalogs.Concrete_CIP.ClassRectangularColumn());
                     }
                     if (MMM_reBARtYPE == 2)
                     {
-                        mtemp0.Add(new Concrete_CIP.ClassRectangularBeam());
+                        mtemp0.Add(new Catalogs.Concrete_CIP.ClassRectangularBeam());
                     }
                     break;
                 case eFramePropType.Circle:
                     if (MMM_reBARtYPE == 1)
                     {
-                        mtemp0.Add(new Concrete_CIP.ClassCircularColumn());
+                        mtemp0.Add(new Catalogs.Concrete_CIP.ClassCircularColumn());
                     }
                     // -1 is the constructor default, so a circle with no rebar type read is taken
                     // as a steel rod.
                     if (MMM_reBARtYPE == -1)
                     {
-                        mtemp0.Add(new Steel_HotRolled.Rod());
+                        mtemp0.Add(new Catalogs.Steel_HotRolled.Rod());
                     }
                     break;
                 case eFramePropType.General:
                     break;
                 case eFramePropType.DbChannel:
-                    mtemp0.Add(new Steel_HotRolled.ISection());
+                    mtemp0.Add(new Catalogs.Steel_HotRolled.ISection());
                     break;
                 case eFramePropType.Auto:
                     break;
@@ -265,20 +265,20 @@ namespace TalvoVo.LibrarySpace
                     break;
                 // Concrete tee, box and pipe types reuse the steel hot-rolled profiles.
                 case eFramePropType.ConcreteTee:
-                    mtemp0.Add(new Steel_HotRolled.Tee());
+                    mtemp0.Add(new Catalogs.Steel_HotRolled.Tee());
                     break;
                 case eFramePropType.ConcreteBox:
-                    mtemp0.Add(new Steel_HotRolled.Box());
+                    mtemp0.Add(new Catalogs.Steel_HotRolled.Box());
                     break;
                 case eFramePropType.ConcretePipe:
-                    mtemp0.Add(new Steel_HotRolled.Pipe());
+                    mtemp0.Add(new Catalogs.Steel_HotRolled.Pipe());
                     break;
                 case eFramePropType.ConcreteCross:
                     break;
                 case eFramePropType.SteelPlate:
                     break;
                 case eFramePropType.SteelRod:
-                    mtemp0.Add(new Steel_HotRolled.Rod());
+                    mtemp0.Add(new Catalogs.Steel_HotRolled.Rod());
                     break;
                 case eFramePropType.PCCGirderSuperT:
                     break;

@@ -1,4 +1,3 @@
-using TalvoVo.LibraryStandard;
 using System;
 using System.Windows.Forms;
 

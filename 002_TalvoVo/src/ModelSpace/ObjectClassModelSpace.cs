@@ -179,7 +179,7 @@ namespace TalvoVo.ModelSpace
             }
             try
             {
-                SAP2000v1.cSapModel m_link = link as SAP2000v1.cSapModel;
+                CSiBridge1.cSapModel m_link = link as CSiBridge1.cSapModel;
                 m_propmats = new LibrarySpace.PropertyClassMaterials(m_link.PropMaterial);
                 m_propframes = new LibrarySpace.PropertyClassFrames(m_link.PropFrame);
                 m_propareas = new LibrarySpace.PropertyClassAreas(m_link.PropArea);
@@ -222,9 +222,9 @@ namespace TalvoVo.ModelSpace
                 // Points must be built first, because the frame and area objects are given
                 // m_objPoints. For ETABS, the whole model is passed rather than the PointObj
                 // interface.
-                m_objPoints = new ObjectClassPoints(c_link);
-                m_objFrames = new ObjectClassFrames(c_link, m_objPoints);
-                m_objAreas = new ObjectClassAreas(c_link, m_objPoints);
+                m_objPoints = new ObjectClassPoints(c_link.PointObj);
+                m_objFrames = new ObjectClassFrames(c_link.FrameObj, m_objPoints);
+                m_objAreas = new ObjectClassAreas(c_link.AreaObj, m_objPoints);
             }
             catch (Exception)
             {//do nothing   
