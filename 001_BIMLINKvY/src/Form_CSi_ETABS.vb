@@ -101,12 +101,12 @@ Public Class Form_CSi_ETABS
 
         ' These labels are filled on the UI thread from the OAPIStatic counts before the count
         ' worker starts.
-        Me.UC_BimLink1.ItemName = String.Format("Materials ({0})", Me.mmm_reader.CSiModel.DicCounter(TalvoVo.ModelSpace.ObjectClassModelSpace.ElementsType.ModelMaterials))
+        Me.UC_BimLink1.ItemName = String.Format("Materials ({0})", Me.mmm_reader.CSiModel.DicCounter(TalvoVo.ModelSpace.ObjectClassModelSpace.ElementsType.PropMaterial))
         Me.UC_BimLink2.ItemName = String.Format("Prop Frames ({0})", Me.mmm_reader.CSiModel.mm_prop_Frames)
         Me.UC_BimLink3.ItemName = String.Format("Prop Areas ({0})", Me.mmm_reader.CSiModel.mm_prop_Areas)
         Me.UC_BimLink4.ItemName = String.Format("Obj Frames ({0})", Me.mmm_reader.CSiModel.m_Obj_Frames)
         Me.UC_BimLink5.ItemName = String.Format("Obj Areas ({0})", Me.mmm_reader.CSiModel.m_Obj_Areas)
-        Me.UC_BimLink6.ItemName = String.Format("Obj Points ({0})", Me.mmm_reader.CSiModel.DicCounter(TalvoVo.ModelSpace.ObjectClassModelSpace.ElementsType.ModelGeomPoints))
+        Me.UC_BimLink6.ItemName = String.Format("Obj Points ({0})", Me.mmm_reader.CSiModel.DicCounter(TalvoVo.ModelSpace.ObjectClassModelSpace.ElementsType.PointObj))
 
         Me.BW01.RunWorkerAsync()
 

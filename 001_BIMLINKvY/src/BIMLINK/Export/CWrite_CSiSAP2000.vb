@@ -231,9 +231,9 @@ Namespace BIMLINK.Export
                     ' Any material that is neither concrete nor steel is created as a NoDesign
                     ' material.
                     Select Case mat.Type
-                        Case MaterialItem.MaterialItemTypeEnum.CONCRETE
+                        Case MaterialItem.MaterialItemTypeEnum.MATERIAL_CONCRETE
                             Create_NewMaterial_Concrete(New Info_PropMaterial With {.Name = mat.MaterialName, .Weight = mat.ProfileDensity})
-                        Case MaterialItem.MaterialItemTypeEnum.STEEL
+                        Case MaterialItem.MaterialItemTypeEnum.MATERIAL_STEEL
                             Create_NewMaterial_Steel(New Info_PropMaterial With {.Name = mat.MaterialName, .Weight = mat.ProfileDensity})
                         Case Else
                             Create_NewMaterial_NODESIGN(New Info_PropMaterial With {.Name = mat.MaterialName, .Weight = mat.ProfileDensity})

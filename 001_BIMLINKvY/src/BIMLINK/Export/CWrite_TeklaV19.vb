@@ -102,20 +102,20 @@ Namespace BIMLINK.Export
         Public Overloads Sub CreateMaterials(idic As List(Of TalvoVo.LibrarySpace.ProperyClassMaterial))
             ' These Add calls throw on a second call on the same instance, because eqnames is
             ' never cleared.
-            Me.eqnames.Add(MaterialItem.MaterialItemTypeEnum.CONCRETE.ToString,
-                           MaterialItem.MaterialItemTypeEnum.CONCRETE)
-            Me.eqnames.Add(MaterialItem.MaterialItemTypeEnum.METAL.ToString,
-                           MaterialItem.MaterialItemTypeEnum.METAL)
-            Me.eqnames.Add(MaterialItem.MaterialItemTypeEnum.PLASTIC.ToString,
-                           MaterialItem.MaterialItemTypeEnum.PLASTIC)
-            Me.eqnames.Add(MaterialItem.MaterialItemTypeEnum.RUBBER.ToString,
-                           MaterialItem.MaterialItemTypeEnum.RUBBER)
-            Me.eqnames.Add(MaterialItem.MaterialItemTypeEnum.TIMBER.ToString,
-                           MaterialItem.MaterialItemTypeEnum.TIMBER)
-            Me.eqnames.Add(MaterialItem.MaterialItemTypeEnum.MASONRY.ToString,
-                           MaterialItem.MaterialItemTypeEnum.MASONRY)
-            Me.eqnames.Add(MaterialItem.MaterialItemTypeEnum.UNDEFINED.ToString,
-                           MaterialItem.MaterialItemTypeEnum.UNDEFINED)
+            Me.eqnames.Add(MaterialItem.MaterialItemTypeEnum.MATERIAL_CONCRETE.ToString,
+                           MaterialItem.MaterialItemTypeEnum.MATERIAL_CONCRETE)
+            Me.eqnames.Add(MaterialItem.MaterialItemTypeEnum.MATERIAL_STEEL.ToString,
+                           MaterialItem.MaterialItemTypeEnum.MATERIAL_STEEL)
+            Me.eqnames.Add(MaterialItem.MaterialItemTypeEnum.MATERIAL_MISC.ToString,
+                           MaterialItem.MaterialItemTypeEnum.MATERIAL_MISC)
+            Me.eqnames.Add(MaterialItem.MaterialItemTypeEnum.MATERIAL_REBAR.ToString,
+                           MaterialItem.MaterialItemTypeEnum.MATERIAL_REBAR)
+            Me.eqnames.Add(MaterialItem.MaterialItemTypeEnum.MATERIAL_TIMBER.ToString,
+                           MaterialItem.MaterialItemTypeEnum.MATERIAL_TIMBER)
+            Me.eqnames.Add(MaterialItem.MaterialItemTypeEnum.MATERIAL_REBAR_MESH.ToString,
+                           MaterialItem.MaterialItemTypeEnum.MATERIAL_REBAR_MESH)
+            Me.eqnames.Add(MaterialItem.MaterialItemTypeEnum.MATERIAL_UNKNOWN.ToString,
+                           MaterialItem.MaterialItemTypeEnum.MATERIAL_UNKNOWN)
 
             For Each sect As TalvoVo.LibrarySpace.ProperyClassMaterial In idic
                 Dim mymat As New MaterialItem

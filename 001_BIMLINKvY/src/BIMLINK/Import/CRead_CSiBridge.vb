@@ -116,7 +116,7 @@ Namespace BIMLINK.Import
             CallResult = Mycsimodel.PointObj.GetCoordCartesian(X1.Name, X1.X, X1.Y, X1.Z)
             CallResult = Mycsimodel.PointObj.GetCoordCartesian(X2.Name, X2.X, X2.Y, X2.Z)
 
-            CallResult = GetDesignOrientation(FrameDesignOrient, X1, X2)
+            CallResult = MyBase.GetDesignOrientation(FrameDesignOrient, X1, X2)
             Return CallResult
         End Function
         ''' <summary>
@@ -518,7 +518,7 @@ infoName.TW + infoName.DistBack2Back) & "-" & infoName.TF & "-" & infoName.T2
                         .ProfileName = infoName.Name
                     }
                     callresultlocal = prop.Get_PropFrame(Me.Mycsimodel)
-                    ProfileString_Dyn = prop.GetDynamicName()
+                    ProfileString_Dyn = prop.GetDynamicName(False)
 
                 Case 2 ' STEEL CHANNEL
                     Dim prop As PropFrames.CPropFrame_SteelChannel_C = New CPropFrame_SteelChannel_C With {

@@ -292,7 +292,7 @@ Namespace BIMLINK.Import
             m_CallResult = Me.m_Mycsimodel.PointObj.GetCoordCartesian(InicioPuntoINfo.Name, InicioPuntoINfo.X, InicioPuntoINfo.Y, InicioPuntoINfo.Z)
             m_CallResult = Me.m_Mycsimodel.PointObj.GetCoordCartesian(FINALPuntoINfo.Name, FINALPuntoINfo.X, FINALPuntoINfo.Y, FINALPuntoINfo.Z)
 
-            m_CallResult = GetDesignOrientation(FrameDesignOrient, InicioPuntoINfo, FINALPuntoINfo)
+            m_CallResult = MyBase.GetDesignOrientation(FrameDesignOrient, InicioPuntoINfo, FINALPuntoINfo)
 
 
             Return m_CallResult

@@ -70,7 +70,7 @@ Namespace BIMLINK.Import
             CallResult = Mycsimodel.PointObj.GetCoordCartesian(PJFIN.Name, PJFIN.X, PJFIN.Y, PJFIN.Z)
             ' Classifies the frame from its start and end coordinates. The result is returned
             ' through FrameDesignOrient.
-            CallResult = GetDesignOrientation(FrameDesignOrient, PJINI, PJFIN)
+            CallResult = MyBase.GetDesignOrientation(FrameDesignOrient, PJINI, PJFIN)
             Return CallResult
         End Function
         ''' <summary>

@@ -23,7 +23,7 @@ Namespace BIMLINK.Links
                 Try
                     ' GetActiveObject throws when no instance is registered under this ProgID; the
                     ' message is shown and myCSIObject keeps its previous value.
-                    myCSIObject = Runtime.InteropServices.Marshal.GetActiveObject("CSI.ETABS.API.ETABSObject")
+                    myCSIObject = New ETABSv1.Helper().GetObject("CSI.ETABS.API.ETABSObject")
                 Catch ex As Exception
                     MsgBox("No running instance of the program found or failed to attach.")
                 End Try
@@ -92,7 +92,7 @@ Namespace BIMLINK.Links
                 'get the active CSiBridge object
                 Try
                     ' Attaches through the generic CSiAPIv1 interface using the CSiBridge ProgID.
-                    myCSIObject = Runtime.InteropServices.Marshal.GetActiveObject("CSI.CSIBRIDGE.API.SapObject")
+                    myCSIObject = New CSiAPIv1.Helper().GetObject("CSI.CSIBRIDGE.API.SapObject")
                 Catch ex As Exception
                     MsgBox("No running instance of the program found or failed to attach.")
                 End Try
@@ -143,7 +143,7 @@ Namespace BIMLINK.Links
                 Try
                     ' Same behaviour as the ETABS link: on failure the error is reported and
                     ' myCSIObject is left as it was.
-                    myCSIObject = Runtime.InteropServices.Marshal.GetActiveObject("CSI.SAP2000.API.SapObject")
+                    myCSIObject = New SAP2000v1.Helper().GetObject("CSI.SAP2000.API.SapObject")
                 Catch ex As Exception
                     MsgBox("No running instance of the program found or failed to attach.")
                 End Try

@@ -5,6 +5,7 @@ Imports Tekla.Structures
 Imports Tekla.Structures.Solid
 Imports Tekla.Structures.Geometry3d
 Imports MODELESTRUCTURAL = Tekla.Structures.Model
+Imports Tekla.Structures.Model
 Imports Tekla.Structures.Model.UI
 
 Namespace BIMLINK.Tester
