@@ -610,46 +610,46 @@ namespace CSiAPIv1.StandIn
             if (r == 0) DeckType = (eDeckType)t;
             return r;
         }
-        /// <summary>Reads the named dimensions of a slab or deck section into the outputs, in order.</summary>
-        private int Dims(string Name, string kind, string[] keys, double[] values)
+        /// <summary>Reads the named dimensions of a slab or deck section of the given type into the outputs, in order.</summary>
+        private int Dims(string Name, string kind, int type, string[] keys, double[] values)
         {
             var s = Sec(Name, kind);
-            if (s == null) return 1;
+            if (s == null || s.Type != type) return 1;
             for (int i = 0; i < keys.Length; i++) values[i] = s.V(keys[i]);
             return 0;
         }
         public int GetSlabWaffle(string Name, ref double OverallDepth, ref double SlabThickness, ref double StemWidthTop, ref double StemWidthBot, ref double RibSpacingDir1, ref double RibSpacingDir2)
         {
             var v = new double[6];
-            int r = Dims(Name, "Slab", new[] { "OverallDepth", "SlabThickness", "StemWidthTop", "StemWidthBot", "RibSpacingDir1", "RibSpacingDir2" }, v);
+            int r = Dims(Name, "Slab", (int)eSlabType.Waffle, new[] { "OverallDepth", "SlabThickness", "StemWidthTop", "StemWidthBot", "RibSpacingDir1", "RibSpacingDir2" }, v);
             OverallDepth = v[0]; SlabThickness = v[1]; StemWidthTop = v[2]; StemWidthBot = v[3]; RibSpacingDir1 = v[4]; RibSpacingDir2 = v[5];
             return r;
         }
         public int GetSlabRibbed(string Name, ref double OverallDepth, ref double SlabThickness, ref double StemWidthTop, ref double StemWidthBot, ref double RibSpacing, ref int RibsParallelTo)
         {
             var v = new double[6];
-            int r = Dims(Name, "Slab", new[] { "OverallDepth", "SlabThickness", "StemWidthTop", "StemWidthBot", "RibSpacing", "RibsParallelTo" }, v);
+            int r = Dims(Name, "Slab", (int)eSlabType.Ribbed, new[] { "OverallDepth", "SlabThickness", "StemWidthTop", "StemWidthBot", "RibSpacing", "RibsParallelTo" }, v);
             OverallDepth = v[0]; SlabThickness = v[1]; StemWidthTop = v[2]; StemWidthBot = v[3]; RibSpacing = v[4]; RibsParallelTo = (int)v[5];
             return r;
         }
         public int GetDeckFilled(string Name, ref double SlabDepth, ref double RibDepth, ref double RibWidthTop, ref double RibWidthBot, ref double RibSpacing, ref double ShearThickness, ref double UnitWeight, ref double ShearStudDia, ref double ShearStudHt, ref double ShearStudFu)
         {
             var v = new double[10];
-            int r = Dims(Name, "Deck", new[] { "SlabDepth", "RibDepth", "RibWidthTop", "RibWidthBot", "RibSpacing", "ShearThickness", "UnitWeight", "ShearStudDia", "ShearStudHt", "ShearStudFu" }, v);
+            int r = Dims(Name, "Deck", (int)eDeckType.Filled, new[] { "SlabDepth", "RibDepth", "RibWidthTop", "RibWidthBot", "RibSpacing", "ShearThickness", "UnitWeight", "ShearStudDia", "ShearStudHt", "ShearStudFu" }, v);
             SlabDepth = v[0]; RibDepth = v[1]; RibWidthTop = v[2]; RibWidthBot = v[3]; RibSpacing = v[4]; ShearThickness = v[5]; UnitWeight = v[6]; ShearStudDia = v[7]; ShearStudHt = v[8]; ShearStudFu = v[9];
             return r;
         }
         public int GetDeckSolidSlab(string Name, ref double SlabDepth, ref double ShearStudDia, ref double ShearStudHt, ref double ShearStudFu)
         {
             var v = new double[4];
-            int r = Dims(Name, "Deck", new[] { "SlabDepth", "ShearStudDia", "ShearStudHt", "ShearStudFu" }, v);
+            int r = Dims(Name, "Deck", (int)eDeckType.SolidSlab, new[] { "SlabDepth", "ShearStudDia", "ShearStudHt", "ShearStudFu" }, v);
             SlabDepth = v[0]; ShearStudDia = v[1]; ShearStudHt = v[2]; ShearStudFu = v[3];
             return r;
         }
         public int GetDeckUnfilled(string Name, ref double RibDepth, ref double RibWidthTop, ref double RibWidthBot, ref double RibSpacing, ref double ShearThickness, ref double UnitWeight)
         {
             var v = new double[6];
-            int r = Dims(Name, "Deck", new[] { "RibDepth", "RibWidthTop", "RibWidthBot", "RibSpacing", "ShearThickness", "UnitWeight" }, v);
+            int r = Dims(Name, "Deck", (int)eDeckType.Unfilled, new[] { "RibDepth", "RibWidthTop", "RibWidthBot", "RibSpacing", "ShearThickness", "UnitWeight" }, v);
             RibDepth = v[0]; RibWidthTop = v[1]; RibWidthBot = v[2]; RibSpacing = v[3]; ShearThickness = v[4]; UnitWeight = v[5];
             return r;
         }
@@ -925,7 +925,7 @@ namespace CSiAPIv1.StandIn
             var a = new Area { Section = PropName, IsOpening = PropName == "None", GUID = ModelData.NewGuid() };
             for (int i = 0; i < NumberPoints; i++) a.Points.Add(M.PointAt(X[i], Y[i], Z[i]));
             Name = string.IsNullOrEmpty(UserName) ? ModelData.NextName(M.Areas, "") : UserName;
-            a.Label = (Z.Take(NumberPoints).Distinct().Count() == 1 ? "F" : "W") + Name;
+            a.Label = (a.IsOpening ? "A" : Z.Take(NumberPoints).Distinct().Count() == 1 ? "F" : "W") + Name;
             a.Story = M.StoryAt(Z.Take(NumberPoints).Max());
             M.Areas[Name] = a;
             return 0;

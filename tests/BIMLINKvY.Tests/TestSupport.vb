@@ -41,6 +41,14 @@ Public Module Models
         Return path
     End Function
 
+    ''' <summary>Copies a model file of the tests' Models folder to a new temporary file and names it in the setting.</summary>
+    Public Function Copy(setting As String, modelFile As String) As String
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "bimlink-" & Guid.NewGuid().ToString("N") & ".json")
+        File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Models", modelFile), path)
+        Environment.SetEnvironmentVariable(setting, path)
+        Return path
+    End Function
+
     Public Sub Clear(ParamArray settings As String())
         For Each setting In settings
             Environment.SetEnvironmentVariable(setting, Nothing)
