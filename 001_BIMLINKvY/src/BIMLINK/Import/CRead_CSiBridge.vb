@@ -1076,7 +1076,7 @@ infoName.TW + infoName.DistBack2Back) & "-" & infoName.TF & "-" & infoName.T2
 
 
             For i As Integer = 0 To infoX.NumberNames - 1
-                MyNamesL.Add(String.Format("{0}_{1}", "F", infoX.MyName(i)))
+                MyNamesL.Add(Me.KeyCODES_LABEL(String.Format("5_{0}", infoX.MyName(i))).Substring(2))
             Next
 
             Dim prop11 = From ss
