@@ -868,7 +868,7 @@ Public Class Form_CSi_ETABS
             Dim listContourPlateFLOOR As List(Of Info_AreaFloor) = Me.TeklaReader.FromSubFilter_GetInfoAreaObjects(StruModel, ContourPlate.ContourPlateTypeEnum.SLAB)
 
             StruModel.Reset()
-            Dim ListContourPlatesPLATE As List(Of Info_AreaFloor) = Me.TeklaReader.FromSubFilter_GetInfoAreaObjects(StruModel, ContourPlate.ContourPlateTypeEnum.WALL)
+            Dim ListContourPlatesPLATE As List(Of Info_AreaFloor) = Me.TeklaReader.FromSubFilter_GetInfoAreaObjects(StruModel, ContourPlate.ContourPlateTypeEnum.PLATE)
 
 
             If listContourPlateFLOOR.Count > 0 Then Me.BETA_TEST_FLOORS_Click_SLABS(listContourPlateFLOOR)

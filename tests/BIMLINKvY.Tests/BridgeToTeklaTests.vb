@@ -46,7 +46,7 @@ Public Class BridgeToTeklaTests
     <Fact>
     Public Sub SelectedObjectsOnlyExportsTheSelection()
         Dim bridgeFile As String = Models.Copy("CSIBRIDGE_MODEL", "sap2000_frame.json")
-        IO.File.WriteAllText(bridgeFile, IO.File.ReadAllText(bridgeFile).TrimEnd().TrimEnd("}"c) & ", ""Selected"": [ { ""Type"": 2, ""Name"": ""5"" }, { ""Type"": 5, ""Name"": ""2"" } ] }")
+        Models.Edit(bridgeFile, "Selected", {New With {.Type = 2, .Name = "5"}, New With {.Type = 5, .Name = "2"}})
         Models.Copy("TEKLA_MODEL", "tekla_empty.json")
         Dim window As Form_CSi_BRIDGE = OpenBridgeToTekla()
         window.ChBx_All_ALL2.Checked = True

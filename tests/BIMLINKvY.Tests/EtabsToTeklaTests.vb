@@ -76,7 +76,7 @@ Public Class EtabsToTeklaTests
     <Fact>
     Public Sub SelectedObjectsOnlyExportsTheSelectedFrames()
         Dim etabsFile As String = Models.Copy("ETABS_MODEL", "etabs_frame.json")
-        IO.File.WriteAllText(etabsFile, IO.File.ReadAllText(etabsFile).TrimEnd().TrimEnd("}"c) & ", ""Selected"": [ { ""Type"": 2, ""Name"": ""1"" }, { ""Type"": 2, ""Name"": ""3"" } ] }")
+        Models.Edit(etabsFile, "Selected", {New With {.Type = 2, .Name = "1"}, New With {.Type = 2, .Name = "3"}})
         Models.Copy("TEKLA_MODEL", "tekla_empty.json")
         Dim window As Form_CSi_ETABS = OpenEtabsToTekla()
         window.ChBx_All_ALL2.Checked = True

@@ -47,7 +47,7 @@ Public Class Sap2000ToTeklaTests
     <Fact>
     Public Sub SelectedObjectsOnlyExportsTheSelection()
         Dim sapFile As String = Models.Copy("SAP2000_MODEL", "sap2000_frame.json")
-        IO.File.WriteAllText(sapFile, IO.File.ReadAllText(sapFile).TrimEnd().TrimEnd("}"c) & ", ""Selected"": [ { ""Type"": 2, ""Name"": ""2"" }, { ""Type"": 5, ""Name"": ""1"" } ] }")
+        Models.Edit(sapFile, "Selected", {New With {.Type = 2, .Name = "2"}, New With {.Type = 5, .Name = "1"}})
         Models.Copy("TEKLA_MODEL", "tekla_empty.json")
         Dim window As Form_CSi_SAP2000 = OpenSap2000ToTekla()
         window.ChBx_All_ALL2.Checked = True

@@ -49,6 +49,13 @@ Public Module Models
         Return path
     End Function
 
+    ''' <summary>Sets one top-level entry of a model file.</summary>
+    Public Sub Edit(path As String, key As String, value As Object)
+        Dim model As Linq.JObject = Linq.JObject.Parse(File.ReadAllText(path))
+        model(key) = Linq.JToken.FromObject(value)
+        File.WriteAllText(path, model.ToString())
+    End Sub
+
     Public Sub Clear(ParamArray settings As String())
         For Each setting In settings
             Environment.SetEnvironmentVariable(setting, Nothing)
