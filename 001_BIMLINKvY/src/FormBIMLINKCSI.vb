@@ -68,7 +68,6 @@ Public Class FormBIMLINKCSI
     ''' radio button choices are not consulted here.
     ''' </summary>
     Private Sub BT_IMP_EXP_ETABS_Click(sender As Object, e As EventArgs) Handles BT_IMP_EXP_SAP2000.Click
-        Dim Po As New TalvoVo.OAPIStatic(mySap2000Object)
 
         ' Both checks get the same button, so it turns GreenYellow if either link succeeds, and a
         ' later success overwrites an earlier one.
@@ -81,6 +80,7 @@ Public Class FormBIMLINKCSI
             If IsNothing(myEtabsModel) Or IsNothing(mySap2000Model) Then
                 Exit Sub
             End If
+            Dim Po As New TalvoVo.OAPIStatic(mySap2000Object)
             CSiReader = New Import.CRead_CSiSAP2000(mySap2000Model, Label1)
             CSiWriter = New Export.CWrite_CSiEtabs(myEtabsModel, Label1)
             '------
