@@ -766,9 +766,9 @@ namespace CSiAPIv1.StandIn
         /// <summary>Adds a frame between two points (joined to any point already there); Name is the new frame's name.</summary>
         public int AddByCoord(double xi, double yi, double zi, double xj, double yj, double zj, ref string Name, string PropName = "Default", string UserName = "", string CSys = "Global")
         {
-            if (PropName != "Default" && PropName != "None" && !M.FrameSections.ContainsKey(PropName ?? "")) return 1;
+            if (!string.IsNullOrEmpty(PropName) && PropName != "Default" && PropName != "None" && !M.FrameSections.ContainsKey(PropName)) return 1;
             if (!string.IsNullOrEmpty(UserName) && M.Frames.ContainsKey(UserName)) return 1;
-            var f = new Frame { Point1 = M.PointAt(xi, yi, zi), Point2 = M.PointAt(xj, yj, zj), Section = PropName, GUID = ModelData.NewGuid() };
+            var f = new Frame { Point1 = M.PointAt(xi, yi, zi), Point2 = M.PointAt(xj, yj, zj), Section = string.IsNullOrEmpty(PropName) ? "Default" : PropName, GUID = ModelData.NewGuid() };
             Name = string.IsNullOrEmpty(UserName) ? ModelData.NextName(M.Frames, "") : UserName;
             f.DesignOrientation = M.FrameOrientation(f);
             f.Label = (f.DesignOrientation == 1 ? "C" : f.DesignOrientation == 2 ? "B" : "D") + Name;

@@ -206,8 +206,8 @@ namespace CSiAPIv1.StandIn
 
         public int Save(string fileName)
         {
-            string path = string.IsNullOrEmpty(fileName) ? FilePath : fileName;
-            if (string.IsNullOrEmpty(path)) return 1;
+            string path = string.IsNullOrEmpty(fileName) ? FilePath : Path.GetFullPath(fileName.Replace('\\', Path.DirectorySeparatorChar));
+            if (string.IsNullOrEmpty(path) || !Directory.Exists(Path.GetDirectoryName(path))) return 1;
             try
             {
                 File.WriteAllText(path, JsonConvert.SerializeObject(this, Formatting.Indented));

@@ -157,7 +157,7 @@ Namespace BIMLINK
                 allGrids = TeklaReader.GetLOF_InfoGrid(TeklaReader.GetAllObjsWType(Tekla.Structures.Model.ModelObject.ModelObjectEnum.GRID))
                 numberOfGrids = allGrids.Count
 
-                If numberOfGrids < 0 Then
+                If numberOfGrids > 0 Then
                 Else
                     Return 0
                 End If
