@@ -57,6 +57,15 @@ End Class
 
 Public Class StartTests
     <Fact>
+    Public Sub SplashScreenShowsWithItsArt()
+        Dim splash As New FrmPresentation2()
+        splash.Show()
+        Application.DoEvents()
+        Assert.True(splash.Visible)
+        splash.Close()
+    End Sub
+
+    <Fact>
     Public Sub MainWindowClosesWithoutTheLaunchersArgument()
         Dim main As New frm_BIMLINKExchangePARENT()
         Using closer As New MessageBoxCloser()

@@ -128,21 +128,16 @@ Public Class TesterTests
     End Sub
 
     <Fact>
-    Public Sub CircularColumnComponentGoesOnTheSelectedColumn()
-        Dim path = Pick(3)
+    Public Sub ColumnComponentsGoOnTheSelectedColumn()
+        Dim circularModel = Pick(3)
         CLASS_REBAR_COLUMN_CIRCULAR.APPLY_REBAR_(New Model())
-        Dim column As JToken = Components(path).Single()
-        Assert.Equal({"30000082", "standard83_D_8D20", "00000000-0000-0000-0000-000000000003"},
-                     {CStr(column("Number")), CStr(column("AttributesFile")), CStr(column("Inputs")(0)("Object"))})
-    End Sub
-
-    <Fact>
-    Public Sub RectangularColumnComponentGoesOnTheSelectedColumn()
-        Dim path = Pick(2)
+        Dim rectangularModel = Pick(2)
         CLASS_REBAR_COLUMN_RECTANGULAR.APPLY_REBAR_(New Model())
-        Dim column As JToken = Components(path).Single()
-        Assert.Equal({"30000083", "EC_REINF_20D25", "00000000-0000-0000-0000-000000000002"},
-                     {CStr(column("Number")), CStr(column("AttributesFile")), CStr(column("Inputs")(0)("Object"))})
+        For Each expected In {({"30000082", "standard83_D_8D20", "00000000-0000-0000-0000-000000000003"}, circularModel),
+                              ({"30000083", "EC_REINF_20D25", "00000000-0000-0000-0000-000000000002"}, rectangularModel)}
+            Dim column As JToken = Components(expected.Item2).Single()
+            Assert.Equal(expected.Item1, {CStr(column("Number")), CStr(column("AttributesFile")), CStr(column("Inputs")(0)("Object"))})
+        Next
     End Sub
 
     <Fact>
