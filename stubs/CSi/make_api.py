@@ -45,5 +45,8 @@ for line in lines:
             members.append("        " + sig[:i + 1] + ";")
             break
 out.append("}")
-text = "\n".join(out).replace("#if ETABS\n#elif SAP2000\n#elif BRIDGE\n#else\n#endif\n", "")
-open("Api.cs", "w").write(text + "\n")
+text = "\n".join(out) + "\n"
+empty = re.compile(r"^#if .*\n(?:#(?:elif .*|else)\n)*#endif\n", re.M)
+while empty.search(text):
+    text = empty.sub("", text)
+open("Api.cs", "w").write(text)

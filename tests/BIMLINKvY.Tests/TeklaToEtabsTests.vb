@@ -17,28 +17,8 @@ Public Class TeklaToEtabsTests
     End Function
 
     Friend Shared Function Describe(model As ETABSv1.cSapModel) As String
-        Dim text As New Text.StringBuilder()
+        Dim text As New Text.StringBuilder(TeklaToSap2000Tests.DescribeObjects(model))
         Dim n As Integer, names As String() = Nothing
-        model.FrameObj.GetNameList(n, names)
-        For Each name In names
-            Dim p1 = "", p2 = "", section = "", auto = "", angle = 0.0, advanced = False
-            model.FrameObj.GetPoints(name, p1, p2)
-            model.FrameObj.GetSection(name, section, auto)
-            model.FrameObj.GetLocalAxes(name, angle, advanced)
-            Dim x1, y1, z1, x2, y2, z2 As Double
-            model.PointObj.GetCoordCartesian(p1, x1, y1, z1)
-            model.PointObj.GetCoordCartesian(p2, x2, y2, z2)
-            Dim cardinal = 0, mirror = False, stiff = False, o1 As Double() = Nothing, o2 As Double() = Nothing, cs = ""
-            model.FrameObj.GetInsertionPoint(name, cardinal, mirror, stiff, o1, o2, cs)
-            text.AppendLine($"frame {name} {section} ({x1},{y1},{z1})-({x2},{y2},{z2}) angle {angle} cardinal {cardinal}")
-        Next
-        model.AreaObj.GetNameList(n, names)
-        For Each name In names
-            Dim count = 0, points As String() = Nothing, section = ""
-            model.AreaObj.GetPoints(name, count, points)
-            model.AreaObj.GetProperty(name, section)
-            text.AppendLine($"area {name} {section} {count}")
-        Next
         model.GridSys.GetNameList(n, names)
         For Each name In names
             Dim x, y, rz As Double, kind = "", nx = 0, ny = 0, idx As String() = Nothing, idy As String() = Nothing, ox As Double() = Nothing, oy As Double() = Nothing

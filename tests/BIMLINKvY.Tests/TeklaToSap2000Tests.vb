@@ -16,7 +16,8 @@ Public Class TeklaToSap2000Tests
         Return window
     End Function
 
-    Friend Shared Function Describe(model As Object) As String
+    ''' <summary>A line for each frame (section, ends, local angle, cardinal point) and each area (section, corner count) of a CSi model.</summary>
+    Friend Shared Function DescribeObjects(model As Object) As String
         Dim text As New Text.StringBuilder()
         Dim n As Integer, names As String() = Nothing
         model.FrameObj.GetNameList(n, names)
@@ -39,6 +40,12 @@ Public Class TeklaToSap2000Tests
             model.AreaObj.GetProperty(name, section)
             text.AppendLine($"area {name} {section} {count}")
         Next
+        Return text.ToString()
+    End Function
+
+    Friend Shared Function Describe(model As Object) As String
+        Dim text As New Text.StringBuilder(DescribeObjects(model))
+        Dim n As Integer, names As String() = Nothing
         model.CoordSys.GetNameList(n, names)
         For Each name In names
             Dim x, y, z, rz, ry, rx As Double, nx, ny, nz As Integer
