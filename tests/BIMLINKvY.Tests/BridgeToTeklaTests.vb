@@ -16,15 +16,6 @@ Public Class BridgeToTeklaTests
         Return window
     End Function
 
-    Friend Shared Function Finish(button As Button) As List(Of String)
-        Using closer As New MessageBoxCloser()
-            button.PerformClick()
-            Assert.True(PumpUntil(Function() closer.Texts.Any(Function(t) t.StartsWith("Export has finish"))))
-            button.FindForm().Close()
-            Return closer.Texts
-        End Using
-    End Function
-
     <Fact>
     Public Sub ExportsTheWholeModelToTekla()
         Models.Copy("CSIBRIDGE_MODEL", "sap2000_frame.json")
@@ -33,7 +24,7 @@ Public Class BridgeToTeklaTests
         Assert.Equal({"Materials(2)", "Columns(2)", "Beams(2)", "Braces(1)", "Floors(1)", "Walls(1)", "Openings(1)", "Grids (1)"},
                      {window.Chbx_MATS.Text, window.ChBx_Cols.Text, window.ChBx_Beams.Text, window.ChBx_Braces.Text,
                       window.ChBx_Floors.Text, window.ChBx_Walls.Text, window.ChBx_Openings.Text, window.ChBx_Grids.Text})
-        Finish(window.BT_EXPORT_MAIN)
+        EtabsToTeklaTests.Export(window.BT_EXPORT_MAIN)
         ' The steel I section's name comes from CRead_CSiBridge's long dynamic name.
         Assert.Equal({"COLUMN 400*400 C30 (0,0,0)-(0,0,3000)", "COLUMN D500 C30 (6000,0,0)-(6000,0,3000)",
                       "BEAM 600*300 C30 (0,0,3000)-(6000,0,3000)", "BEAM 600*300 C30 (0,5000,3000)-(6000,5000,3000)",
@@ -50,7 +41,7 @@ Public Class BridgeToTeklaTests
         Models.Copy("TEKLA_MODEL", "tekla_empty.json")
         Dim window As Form_CSi_BRIDGE = OpenBridgeToTekla()
         window.ChBx_All_ALL2.Checked = True
-        Finish(window.BT_EXPORT_MAIN)
+        EtabsToTeklaTests.Export(window.BT_EXPORT_MAIN)
         Assert.Equal({"BEAM WI310-5.8-9.7*165-9.7*165 A992 (0,5000,0)-(6000,5000,3000)"},
                      EtabsToTeklaTests.Objects(Of Beam)(ModelObject.ModelObjectEnum.BEAM).Select(AddressOf EtabsToTeklaTests.Describe))
         Assert.Equal({"250.00"}, EtabsToTeklaTests.Objects(Of ContourPlate)(ModelObject.ModelObjectEnum.CONTOURPLATE).Select(Function(p) p.Profile.ProfileString))

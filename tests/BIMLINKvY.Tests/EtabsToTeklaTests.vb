@@ -21,7 +21,8 @@ Public Class EtabsToTeklaTests
     Friend Shared Function Export(button As Button) As List(Of String)
         Using closer As New MessageBoxCloser()
             button.PerformClick()
-            Assert.True(PumpUntil(Function() closer.Texts.Contains("Export has finished")))
+            ' The CSiBridge window says "Export has finish".
+            Assert.True(PumpUntil(Function() closer.Texts.Any(Function(t) t.StartsWith("Export has finish"))))
             button.FindForm().Close()
             Return closer.Texts
         End Using

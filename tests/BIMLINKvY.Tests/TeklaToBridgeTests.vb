@@ -25,7 +25,7 @@ Public Class TeklaToBridgeTests
         ' The counts are Tekla's, and so the grid step runs.
         Assert.Equal({"Columns(2)", "Beams(2)", "PolyBeams(1)", "Floors(2)", "Grids (1)"},
                      {window.ChBx_Cols.Text, window.ChBx_Beams.Text, window.ChBx_Braces.Text, window.ChBx_Floors.Text, window.ChBx_Grids.Text})
-        BridgeToTeklaTests.Finish(window.BT_EXPORT_ALL)
+        EtabsToTeklaTests.Export(window.BT_EXPORT_ALL)
         Assert.Equal(TeklaToSap2000Tests.WholeFrame.Concat({"area 1 TS_200_mm 4", "area 2 TS_250_mm 4",
                       "system Grid_From_Tekla_1 X A B 0 6000 Y 1 2 0 5000 Z +0 +3000 +6000 0 3000 6000",
                       "materials C30 S355", "sections 400*400 B_400*400 C_400*400 D500 HEA300 RECPL600*300",
@@ -44,7 +44,7 @@ Public Class TeklaToBridgeTests
         Dim bridge As CSiBridge1.cSapModel = Nothing
         Dim window As Form_CSi_BRIDGE = OpenTeklaToBridge(bridge)
         window.ChBx_All_ALL2.Checked = True
-        BridgeToTeklaTests.Finish(window.BT_EXPORT_ALL)
+        EtabsToTeklaTests.Export(window.BT_EXPORT_ALL)
         Assert.Equal({"frame 1 HEA300 (0,0,6000)-(3000,0,6000) angle 0 cardinal 8", "frame 2 HEA300 (3000,0,6000)-(6000,0,6000) angle 0 cardinal 8", "area 1 TS_250_mm 4"},
                      TeklaToSap2000Tests.Describe(bridge).Split({vbCrLf, vbLf}, StringSplitOptions.None).Where(Function(l) l.StartsWith("frame") OrElse l.StartsWith("area")))
     End Sub
