@@ -5,6 +5,9 @@ using System.Windows.Forms;
 using AlvoRia;
 using Xunit;
 
+// Windows Forms under Mono is used from one thread at a time: the classes run one after another.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 namespace Main_clases.Tests
 {
     public class UnitsTests
