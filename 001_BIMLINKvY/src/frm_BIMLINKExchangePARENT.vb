@@ -294,6 +294,9 @@ Public Class frm_BIMLINKExchangePARENT
         ' Without a matching argument the form closes from its own Load handler, before any button
         ' can be used.
         If CANCESE Then
+            ' The launcher opens the windows that nothing else opens by naming them beside its argument.
+            If cmdArgs.Contains(NameOf(FormBIMLINKCSI)) Then FormBIMLINKCSI.Show()
+            If cmdArgs.Contains(NameOf(frm_BIMLINK_LINKS)) Then frm_BIMLINK_LINKS.Show()
         Else
             MessageBox.Show("Program not available.")
             Me.Close()

@@ -1,6 +1,6 @@
 ''' <summary>
-''' The windows that only the start opens (by name as the first argument) and the material-map
-''' dialog made for other code.
+''' The windows that the main window opens, behind the launcher check, when the launcher names them
+''' beside its own argument, and the material-map dialog made for other code.
 ''' </summary>
 Public Class StartedWindowTests
     <Fact>

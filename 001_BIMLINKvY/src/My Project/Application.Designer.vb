@@ -1,7 +1,6 @@
 Namespace My
     ''' <summary>
-    ''' The start: the splash screen, then the main window. The two windows that nothing else
-    ''' opens start instead when their class name is the first command-line argument.
+    ''' The start: the splash screen, then the main window.
     ''' </summary>
     Partial Friend Class MyApplication
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>
@@ -14,14 +13,7 @@ Namespace My
         End Sub
 
         Protected Overrides Sub OnCreateMainForm()
-            Select Case If(Me.CommandLineArgs.Count > 0, Me.CommandLineArgs(0), "")
-                Case NameOf(Global.BIMLINKvY.FormBIMLINKCSI)
-                    Me.MainForm = Global.BIMLINKvY.FormBIMLINKCSI
-                Case NameOf(Global.BIMLINKvY.frm_BIMLINK_LINKS)
-                    Me.MainForm = Global.BIMLINKvY.frm_BIMLINK_LINKS
-                Case Else
-                    Me.MainForm = Global.BIMLINKvY.frm_BIMLINKExchangePARENT
-            End Select
+            Me.MainForm = Global.BIMLINKvY.frm_BIMLINKExchangePARENT
         End Sub
 
         Protected Overrides Sub OnCreateSplashScreen()

@@ -220,8 +220,7 @@ namespace TalvoVo.ModelSpace
             {
                 ETABSv1.cSapModel c_link = link as ETABSv1.cSapModel;
                 // Points must be built first, because the frame and area objects are given
-                // m_objPoints. For ETABS, the whole model is passed rather than the PointObj
-                // interface.
+                // m_objPoints.
                 m_objPoints = new ObjectClassPoints(c_link.PointObj);
                 m_objFrames = new ObjectClassFrames(c_link.FrameObj, m_objPoints);
                 m_objAreas = new ObjectClassAreas(c_link.AreaObj, m_objPoints);

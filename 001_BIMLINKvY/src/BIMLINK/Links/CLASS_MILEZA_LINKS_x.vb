@@ -21,7 +21,7 @@ Namespace BIMLINK.Links
             If AttachToInstance = True Then
                 'get the active ETABS object
                 Try
-                    ' GetActiveObject throws when no instance is registered under this ProgID; the
+                    ' Helper.GetObject throws when no instance is registered under this ProgID; the
                     ' message is shown and myCSIObject keeps its previous value.
                     myCSIObject = New ETABSv1.Helper().GetObject("CSI.ETABS.API.ETABSObject")
                 Catch ex As Exception
