@@ -301,7 +301,7 @@ namespace TalvoVo.LibrarySpace.Catalogs
             // Every key here must also be a key in eqtypes, so both lookups succeed for the same
             // section type.
             eqtypes_SUB.Add(eFramePropType.I, ProfileItemSubTypeEnum.PROFILE_I_HOT_ROLLED);
-            eqtypes_SUB.Add(eFramePropType.Channel, ProfileItemSubTypeEnum.PROFILE_C_HOT_ROLLED);
+            eqtypes_SUB.Add(eFramePropType.Channel, ProfileItemSubTypeEnum.PROFILE_U_HOT_ROLLED);
             eqtypes_SUB.Add(eFramePropType.T, ProfileItemSubTypeEnum.PROFILE_T_HOT_ROLLED);
             eqtypes_SUB.Add(eFramePropType.Angle, ProfileItemSubTypeEnum.PROFILE_L_HOT_ROLLED);
             eqtypes_SUB.Add(eFramePropType.Box, ProfileItemSubTypeEnum.PROFILE_P_RECTANGULAR);
