@@ -205,9 +205,9 @@ namespace TalvoVo.LibrarySpace
                     {
                         mtemp0.Add(new Catalogs.Concrete_CIP.ClassCircularColumn());
                     }
-                    // -1 is the constructor default, so a circle with no rebar type read is taken
-                    // as a steel rod.
-                    if (MMM_reBARtYPE == -1)
+                    // -1 is the constructor default and 0 means no rebar, so a circle with no
+                    // rebar is taken as a steel rod.
+                    if (MMM_reBARtYPE == -1 || MMM_reBARtYPE == 0)
                     {
                         mtemp0.Add(new Catalogs.Steel_HotRolled.Rod());
                     }
