@@ -33,11 +33,15 @@ namespace TalvoVo.ModelSpace
                 {
                     foreach (var po_name in i_names)
                     {
-                        // Add throws on a duplicate name, and that moves on to the next product
-                        // branch. Entries added before the throw stay in the dictionary. An
-                        // exception raised by an area after its own try, while looking up corners,
-                        // also lands here.
-                        sord_AREAS.Add(po_name, new ObjectClassArea(ETA, po_name, m_db_popoints));
+                        // An area whose corners are not all in the points collection, or whose
+                        // name repeats, is left out, and the areas after it are still read.
+                        try
+                        {
+                            sord_AREAS.Add(po_name, new ObjectClassArea(ETA, po_name, m_db_popoints));
+                        }
+                        catch (Exception)
+                        {
+                        }
                     }
                 }
 
@@ -52,7 +56,13 @@ namespace TalvoVo.ModelSpace
                     {
                         foreach (var po_name in i_names)
                         {
-                            sord_AREAS.Add(po_name, new ObjectClassArea(SAP, po_name, m_db_popoints));
+                            try
+                            {
+                                sord_AREAS.Add(po_name, new ObjectClassArea(SAP, po_name, m_db_popoints));
+                            }
+                            catch (Exception)
+                            {
+                            }
                         }
                     }
                 }
@@ -66,7 +76,13 @@ namespace TalvoVo.ModelSpace
                         {
                             foreach (var po_name in i_names)
                             {
-                                sord_AREAS.Add(po_name, new ObjectClassArea(BRI, po_name, m_db_popoints));
+                                try
+                                {
+                                    sord_AREAS.Add(po_name, new ObjectClassArea(BRI, po_name, m_db_popoints));
+                                }
+                                catch (Exception)
+                                {
+                                }
                             }
                         }
                     }
