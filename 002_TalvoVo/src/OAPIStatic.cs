@@ -28,14 +28,17 @@ namespace TalvoVo
         {
             // The model wrapper is built once from the SapModel read at construction. CSiModel
             // then returns this same instance.
+            mi_Link = oapi;
             m_model = new ObjectClassModelSpace(oapi.SapModel, CSiSoftLine.Etabs);
         }
         public OAPIStatic(SAP2000v1.cOAPI oapi) : base(oapi, CSiSoftLine.Sap2000)
         {
+            mi_Link = oapi;
             m_model = new ObjectClassModelSpace(oapi.SapModel, CSiSoftLine.Sap2000);
         }
         public OAPIStatic(CSiBridge1.cOAPI oapi) : base(oapi, CSiSoftLine.CSiBridge)
         {
+            mi_Link = oapi;
             m_model = new ObjectClassModelSpace(oapi.SapModel, CSiSoftLine.CSiBridge);
         }
         #endregion
