@@ -57,12 +57,15 @@ namespace TalvoVo
                 // So until the method is directly called, 
                 // the dynamic is more of a promise to RESOLVE an object.  
                 mymmy = acadApplication as dynamic;
-                string oDLL = GetAssemblyFullName();
-                Assembly defAsm = Assembly.LoadFrom(oDLL);
-                Type _cOAPIType = defAsm.GetType("ETABSv1.cOAPI");
+                try
+                {
+                    string oDLL = GetAssemblyFullName();
+                    Assembly defAsm = Assembly.LoadFrom(oDLL);
+                    Type _cOAPIType = defAsm.GetType("ETABSv1.cOAPI");
+                }
+                catch { }
 
-                // Any exception in this block, including a failed DLL load, also ends in the
-                // start-a-new-copy path.
+                // Any other exception in this block also ends in the start-a-new-copy path.
                 SapModel = mymmy.SapModel;
             }
             catch
