@@ -40,6 +40,8 @@ namespace TalvoVo.Tests
             Models.Write("ETABS_MODEL", Models.Csi(false));
             var api = new OAPIStatic(new ETABSv1.Helper().GetObject("CSI.ETABS.API.ETABSObject"));
             var space = api.CSiModel;
+            // Calls on the wrapper reach the program it was built on.
+            Assert.Equal(2, api.SapModel.PropMaterial.Count());
             Assert.Equal(6, space.DicCounter[ObjectClassModelSpace.ElementsType.PointObj]);
             Assert.Equal(4, space.DicCounter[ObjectClassModelSpace.ElementsType.FrameObj]);
             Assert.Equal(2, space.DicCounter[ObjectClassModelSpace.ElementsType.AreaObj]);
@@ -99,12 +101,15 @@ namespace TalvoVo.Tests
                 FrameSections = new
                 {
                     ROD20 = new { Type = 9, Material = "S275", Values = new { T3 = 20.0 } },
+                    ROD0 = new { Type = 9, Material = "S275", RebarType = 0, Values = new { T3 = 20.0 } },
                     R1 = new { Type = 8, Material = "C30", RebarType = -1, Values = new { T3 = 500.0, T2 = 300.0 } }
                 }
             });
             var frames = new PropertyClassFrames(new ETABSv1.Helper().GetObject("CSI.ETABS.API.ETABSObject").SapModel.PropFrame);
-            // A circle with no rebar is a steel rod; a rectangle with no rebar matches no catalog class.
+            // A circle with no rebar is a steel rod, whether the program gives no type or type 0;
+            // a rectangle with no rebar matches no catalog class.
             Assert.IsType<Rod>(frames.Sord_tItems["ROD20"].Profile);
+            Assert.IsType<Rod>(frames.Sord_tItems["ROD0"].Profile);
             Assert.Empty(frames.Sord_tItems["R1"].LOF_prob_Profile);
         }
 
@@ -114,12 +119,13 @@ namespace TalvoVo.Tests
             Models.Write("SAP2000_MODEL", new
             {
                 Points = new Models.Dictionary { ["1"] = new { X = 0.0, Y = 0.0, Z = 0.0 } },
-                Areas = new { A1 = new { Points = new[] { "1", "2", "3" } } }
+                Areas = new { A1 = new { Points = new[] { "1", "2", "3" } }, A2 = new { Points = new[] { "1" } } }
             });
             var space = new OAPIStatic(new SAP2000v1.Helper().GetObject("CSI.SAP2000.API.SapObject")).CSiModel;
             space.UpDate_Reading_ModelObjects();
             Assert.Single(space.Model_POINTS.sord_POINTS);
-            Assert.Empty(Field<SortedDictionary<string, ObjectClassArea>>(space.Model_AREAS, "sord_AREAS"));
+            // The areas after it are still read.
+            Assert.Equal(new[] { "A2" }, Field<SortedDictionary<string, ObjectClassArea>>(space.Model_AREAS, "sord_AREAS").Keys);
         }
 
         [Fact]
