@@ -79,8 +79,8 @@ namespace TalvoVo.LibrarySpace
         {
             try
             {
-                ETABSv1.eSlabType mm_slyabtype = (ETABSv1.eSlabType)ETABSv1.eSlabType.Slab;
-                ETABSv1.eShellType mm_ShellType = (ETABSv1.eShellType)ETABSv1.eShellType.ShellThin;
+                ETABSv1.eSlabType mm_slyabtype = ETABSv1.eSlabType.Slab;
+                ETABSv1.eShellType mm_ShellType = ETABSv1.eShellType.ShellThin;
                 callresult = mm_link.GetSlab(m_name, ref mm_slyabtype, 
                              ref mm_ShellType, ref m_MatProp, ref m_Thickness,ref  m_Color,  ref m_Notes,  ref m_GUID); 
                 // The subtype is recorded from the slab call only when that call returned 0.
@@ -91,7 +91,7 @@ namespace TalvoVo.LibrarySpace
                 // A nonzero code means the name is not a slab, so the wall reading is tried next.
                 if (callresult != 0)
                 {
-                    ETABSv1.eWallPropType mm_WallType = (ETABSv1.eWallPropType)ETABSv1.eWallPropType.Specified;
+                    ETABSv1.eWallPropType mm_WallType = ETABSv1.eWallPropType.Specified;
                     callresult = mm_link.GetWall(m_name, ref mm_WallType,
                                  ref mm_ShellType, ref m_MatProp, ref m_Thickness, ref m_Color, ref m_Notes, ref m_GUID);
                     this.PropAreaSubType = mm_WallType.ToString();
@@ -99,7 +99,7 @@ namespace TalvoVo.LibrarySpace
                 // Reached only when both the slab and wall calls failed.
                 if (callresult != 0)
                 {
-                    ETABSv1.eDeckType mm_DeckType = (ETABSv1.eDeckType)ETABSv1.eDeckType.Filled;
+                    ETABSv1.eDeckType mm_DeckType = ETABSv1.eDeckType.Filled;
                     callresult = mm_link.GetDeck(m_name, ref mm_DeckType,
                                  ref mm_ShellType, ref m_MatProp, ref m_Thickness, ref m_Color, ref m_Notes, ref m_GUID);
                     this.PropAreaSubType = mm_DeckType.ToString();

@@ -37,7 +37,7 @@ namespace TalvoVo.LibrarySpace
             {
                 // Angle is only an initial value for the ref argument and is overwritten by
                 // GetTypeOAPI.
-                ETABSv1.eFramePropType mmm_ePFT = (ETABSv1.eFramePropType)ETABSv1.eFramePropType.Angle;
+                ETABSv1.eFramePropType mmm_ePFT = ETABSv1.eFramePropType.Angle;
                 ETABSv1.cPropFrame mtemp0 = m_link as ETABSv1.cPropFrame;
                 this.callresult = mtemp0.GetMaterial(m_name, ref m_MatProp);
                 this.callresult = mtemp0.GetTypeOAPI(m_name, ref mmm_ePFT);
@@ -67,7 +67,7 @@ namespace TalvoVo.LibrarySpace
                 {
                     // Same steps as the ETABS block but with SAP2000 types. A change to one block
                     // needs the same change in the other two.
-                    SAP2000v1.eFramePropType mmm_ePFT = (SAP2000v1.eFramePropType)SAP2000v1.eFramePropType.Angle;
+                    SAP2000v1.eFramePropType mmm_ePFT = SAP2000v1.eFramePropType.Angle;
                     SAP2000v1.cPropFrame mtemp1 = m_link as SAP2000v1.cPropFrame;
                     this.callresult = mtemp1.GetMaterial(m_name, ref m_MatProp);
                     this.callresult = mtemp1.GetTypeOAPI(m_name, ref mmm_ePFT);
@@ -91,7 +91,7 @@ namespace TalvoVo.LibrarySpace
                     {
                         // Last attempt, with CSiBridge types. A failure here is swallowed, and the
                         // object keeps whatever was read before the failure.
-                        CSiBridge1.eFramePropType mmm_ePFT = (CSiBridge1.eFramePropType)CSiBridge1.eFramePropType.Angle;
+                        CSiBridge1.eFramePropType mmm_ePFT = CSiBridge1.eFramePropType.Angle;
                         CSiBridge1.cPropFrame mtemp2 = m_link as CSiBridge1.cPropFrame;
                         this.callresult = mtemp2.GetMaterial(m_name, ref m_MatProp);
                         this.callresult = mtemp2.GetTypeOAPI(m_name, ref mmm_ePFT);

@@ -17,7 +17,7 @@ namespace TalvoVo.LibrarySpace
             try
             {
                 // Concrete is only an initial value for the ref argument.
-                ETABSv1.eMatType mtemp0 = (ETABSv1.eMatType)ETABSv1.eMatType.Concrete;
+                ETABSv1.eMatType mtemp0 = ETABSv1.eMatType.Concrete;
                 ETABSv1.cPropMaterial mm_link = m_link as ETABSv1.cPropMaterial;
                 callresult = mm_link.GetMaterial(m_name, ref mtemp0, ref m_Color,
                                                  ref m_Notes, ref m_GUID);
@@ -31,7 +31,7 @@ namespace TalvoVo.LibrarySpace
             {
                 try
                 {
-                    SAP2000v1.eMatType mtemp0 = (SAP2000v1.eMatType)SAP2000v1.eMatType.Concrete;
+                    SAP2000v1.eMatType mtemp0 = SAP2000v1.eMatType.Concrete;
                     SAP2000v1.cPropMaterial mm_link = m_link as SAP2000v1.cPropMaterial;
                     callresult = mm_link.GetMaterial(m_name, ref mtemp0, ref m_Color,
                                                      ref m_Notes, ref m_GUID);
@@ -42,7 +42,7 @@ namespace TalvoVo.LibrarySpace
                 {
                     try
                     {
-                        CSiBridge1.eMatType mtemp0 = (CSiBridge1.eMatType)CSiBridge1.eMatType.Concrete;
+                        CSiBridge1.eMatType mtemp0 = CSiBridge1.eMatType.Concrete;
                         CSiBridge1.cPropMaterial mm_link = m_link as CSiBridge1.cPropMaterial;
                         callresult = mm_link.GetMaterial(m_name, ref mtemp0, ref m_Color,
                                                          ref m_Notes, ref m_GUID);
