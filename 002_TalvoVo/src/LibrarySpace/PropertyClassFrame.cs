@@ -19,7 +19,7 @@ namespace TalvoVo.LibrarySpace
             set { mmm_LOF_prob_Profile = value; }
         }
         private List<AbsClassProfileFrame> mmm_LOF_prob_Profile;
-        private int MMM_reBARtYPE;
+        private int m_RebarType;
 
         public PropertyClassFrame(object m_link, string m_name)
             : base(m_name)
@@ -27,7 +27,7 @@ namespace TalvoVo.LibrarySpace
             this.mmm_LOF_prob_Profile = new List<AbsClassProfileFrame>();
             // Stays -1 when no rebar type is read. Get_LOF uses this to tell a steel rod from a
             // concrete circle.
-            MMM_reBARtYPE = -1;
+            m_RebarType = -1;
             m_FramePropType = "";
             m_MatProp = "";
             // Each API is tried in turn. The as cast yields null for another API's object, so the
@@ -50,9 +50,9 @@ namespace TalvoVo.LibrarySpace
                 if ((mm_FPT == PropertyClassFrame.eFramePropType.Rectangular) || (mm_FPT == PropertyClassFrame.eFramePropType.Circle)
                     || mm_FPT == PropertyClassFrame.eFramePropType.ConcreteTee)
                 {
-                    this.callresult = mtemp0.GetTypeRebar(m_name, ref MMM_reBARtYPE);
+                    this.callresult = mtemp0.GetTypeRebar(m_name, ref m_RebarType);
                 }
-                // Get_LOF reads FPT and MMM_reBARtYPE, so it must run after both are set.
+                // Get_LOF reads FPT and m_RebarType, so it must run after both are set.
                 this.LOF_prob_Profile = Get_LOF();
                 // Section dimensions are read only when exactly one catalog class matched.
                 if (LOF_prob_Profile.Count ==1)
@@ -76,7 +76,7 @@ namespace TalvoVo.LibrarySpace
                     if ((mm_FPT == PropertyClassFrame.eFramePropType.Rectangular) || (mm_FPT == PropertyClassFrame.eFramePropType.Circle)
                     || mm_FPT == PropertyClassFrame.eFramePropType.ConcreteTee)
                     {
-                        this.callresult = mtemp1.GetTypeRebar(m_name, ref MMM_reBARtYPE);
+                        this.callresult = mtemp1.GetTypeRebar(m_name, ref m_RebarType);
                     }
                     this.LOF_prob_Profile = Get_LOF();
                     if (LOF_prob_Profile.Count == 1)
@@ -100,7 +100,7 @@ namespace TalvoVo.LibrarySpace
                         if ((mm_FPT == PropertyClassFrame.eFramePropType.Rectangular) || (mm_FPT == PropertyClassFrame.eFramePropType.Circle)
                         || mm_FPT == PropertyClassFrame.eFramePropType.ConcreteTee)
                         {
-                            this.callresult = mtemp2.GetTypeRebar(m_name, ref MMM_reBARtYPE);
+                            this.callresult = mtemp2.GetTypeRebar(m_name, ref m_RebarType);
                         }
                         this.LOF_prob_Profile = Get_LOF();
                         if (LOF_prob_Profile.Count == 1)
@@ -191,23 +191,23 @@ namespace TalvoVo.LibrarySpace
                 case eFramePropType.Rectangular:
                     // Rebar type 1 gives a column and 2 gives a beam. Any other value leaves the
                     // list empty.
-                    if (MMM_reBARtYPE == 1)
+                    if (m_RebarType == 1)
                     {
                         mtemp0.Add(new Catalogs.Concrete_CIP.ClassRectangularColumn());
                     }
-                    if (MMM_reBARtYPE == 2)
+                    if (m_RebarType == 2)
                     {
                         mtemp0.Add(new Catalogs.Concrete_CIP.ClassRectangularBeam());
                     }
                     break;
                 case eFramePropType.Circle:
-                    if (MMM_reBARtYPE == 1)
+                    if (m_RebarType == 1)
                     {
                         mtemp0.Add(new Catalogs.Concrete_CIP.ClassCircularColumn());
                     }
                     // -1 is the constructor default and 0 means no rebar, so a circle with no
                     // rebar is taken as a steel rod.
-                    if (MMM_reBARtYPE == -1 || MMM_reBARtYPE == 0)
+                    if (m_RebarType == -1 || m_RebarType == 0)
                     {
                         mtemp0.Add(new Catalogs.Steel_HotRolled.Rod());
                     }
