@@ -11,34 +11,34 @@ namespace TalvoVo
     /// </summary>
     public class TormeNiaStatic
     {
-        private static object acadApplication = null;
-        private static TormeNiaStatic acadLinkBase = null;
+        private static object etabsApplication = null;
+        private static TormeNiaStatic etabsLinkBase = null;
         object SapModel = null;
-        ETABSv1.cOAPI mymmy;
+        ETABSv1.cOAPI etabsObject;
 
 
         public static TormeNiaStatic GetInstance2()
         {
-            if (acadLinkBase == null)
+            if (etabsLinkBase == null)
             {
-                acadLinkBase = new TormeNiaStatic();
+                etabsLinkBase = new TormeNiaStatic();
             }
-            return acadLinkBase;
+            return etabsLinkBase;
         }
 
         public static object GetInstance()
         {
-            if (acadLinkBase == null)
+            if (etabsLinkBase == null)
             {
-                acadLinkBase = new TormeNiaStatic();
+                etabsLinkBase = new TormeNiaStatic();
             }
-            return acadApplication;
+            return etabsApplication;
         }
 
         /// <summary>
         /// Null until GetInstance or GetInstance2 has run once.
         /// </summary>
-        public static TormeNiaStatic Application { get { return acadLinkBase; } }
+        public static TormeNiaStatic Application { get { return etabsLinkBase; } }
 
         int callresult = -1;
 
@@ -49,14 +49,14 @@ namespace TalvoVo
             {
                 // Throws when no running copy is registered under this ProgID, which sends control
                 // to the catch that starts a new copy.
-                acadApplication = new ETABSv1.Helper().GetObject(progID);
+                etabsApplication = new ETABSv1.Helper().GetObject(progID);
                 // To my knowledge...
                 // dynamic launches the GetType(), GetParameter(), 
                 // InvokeMember chain called DynamicMetaObjectBinder, 
                 // or DMOB, when the method is actually invoked. 
                 // So until the method is directly called, 
                 // the dynamic is more of a promise to RESOLVE an object.  
-                mymmy = acadApplication as dynamic;
+                etabsObject = etabsApplication as dynamic;
                 try
                 {
                     string oDLL = GetAssemblyFullName();
@@ -66,23 +66,23 @@ namespace TalvoVo
                 catch { }
 
                 // Any other exception in this block also ends in the start-a-new-copy path.
-                SapModel = mymmy.SapModel;
+                SapModel = etabsObject.SapModel;
             }
             catch
             {
                 try
                 {
-                    Type acadType = Type.GetTypeFromProgID(progID);
-                    // Failures are swallowed here, leaving acadApplication null.
-                    acadApplication = Activator.CreateInstance(acadType, false);
+                    Type etabsType = Type.GetTypeFromProgID(progID);
+                    // Failures are swallowed here, leaving etabsApplication null.
+                    etabsApplication = Activator.CreateInstance(etabsType, false);
                 }
                 catch { }
             }
 
-            // mymmy is only assigned on the attach path.
-            if (acadApplication as dynamic != null && mymmy != null)
+            // etabsObject is only assigned on the attach path.
+            if (etabsApplication as dynamic != null && etabsObject != null)
             {
-               mymmy.SetAsActiveObject();
+               etabsObject.SetAsActiveObject();
             }
         }
 
