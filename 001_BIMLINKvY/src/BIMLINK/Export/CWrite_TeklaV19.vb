@@ -389,7 +389,7 @@ Namespace BIMLINK.Export
 
             ' Every reader sets this unit value before reading, so the dimensions, coordinates and
             ' thicknesses handed to Tekla all come in the same units.
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(ETABSv1.eUnits.kgf_mm_C)
             'ReadAll Frame prop Infor
             Me.LabelInfoWork.Text = "Reading All Frame Props..."
             ret = CSiReader.Model.PropFrame.GetAllFrameProperties(TeklaInfoPropFrames.NumberNames,
@@ -432,7 +432,7 @@ Namespace BIMLINK.Export
 
             Dim Dynamic_Names_list As New List(Of String)
             'read dimensions by section type
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(ETABSv1.eUnits.kgf_mm_C)
 
             Dim numbernames As Integer = TeklaInfoPropFrames.NumberNames
             For idxSect As Integer = 0 To numbernames - 1
@@ -503,7 +503,7 @@ Namespace BIMLINK.Export
 
 
         Public Sub CreateProfilesBeamClassFaster(CSiReader As Import.CRead_CSiBridge)
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(CSiBridge1.eUnits.kgf_mm_C)
             Me.LabelInfoWork.Text = "Reading Frame Properties from CSi"
             Dim ret As Integer
             Dim TeklaInfoPropFrames As New InfoSTRU.InfoDB_PropFrames
@@ -537,10 +537,10 @@ Namespace BIMLINK.Export
             Dim lisSectionsBridgeNonPris As List(Of InfoSTRU.Info_PropFrame) = onlyNONpris.ToList
             CreateProfiles4Frames(liBrigeFrames)
 
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(CSiBridge1.eUnits.kgf_mm_C)
         End Sub
         Public Sub CreateProfilesBeamClassFaster(CSiReader As Import.CRead_CSiSAP2000)
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(SAP2000v1.eUnits.kgf_mm_C)
             Me.LabelInfoWork.Text = "Reading Frame Properties from CSi"
             Dim ret As Integer
             Dim TeklaInfoPropFrames As New InfoSTRU.InfoDB_PropFrames
@@ -570,12 +570,12 @@ Namespace BIMLINK.Export
 
             Me.LabelInfoWork.Text = "Creating Info Frame Properties in Tekla DB"
             CreateProfiles4Frames(lisFrames)
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(SAP2000v1.eUnits.kgf_mm_C)
         End Sub
 
         Public Sub CreateProfilesBeamClass(CSiReader As CRead_CSiBridge)
 
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(CSiBridge1.eUnits.kgf_mm_C)
             Me.LabelInfoWork.Text = "Reading Frame Properties from CSi"
             Dim ret As Integer
             Dim TeklaInfoPropFrames As New InfoSTRU.InfoDB_PropFrames
@@ -596,7 +596,7 @@ Namespace BIMLINK.Export
 
             TeklaInfoPropFrames.Read_OtherInfo(CSiReader.Model)
 
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(CSiBridge1.eUnits.kgf_mm_C)
 
             Me.LabelInfoWork.Text = "Reading Frame Dynamic Names"
 
@@ -650,14 +650,14 @@ Namespace BIMLINK.Export
             Else
 
             End If
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(CSiBridge1.eUnits.kgf_mm_C)
 
         End Sub
         Public Sub CreateProfilesBeamClass(CSiReader As Import.CRead_CSiSAP2000,
                                            Label1 As System.Windows.Forms.Label)
 
             Try
-                CSiReader.Model.SetPresentUnits(7)
+                CSiReader.Model.SetPresentUnits(SAP2000v1.eUnits.kgf_mm_C)
 
                 Dim TeklaInfoPropFrames As New InfoSTRU.InfoDB_PropFrames
                 'get names list
@@ -726,7 +726,7 @@ Namespace BIMLINK.Export
                                                            Label1 As System.Windows.Forms.Label)
 
             Try
-                CSiReader.Model.SetPresentUnits(7)
+                CSiReader.Model.SetPresentUnits(SAP2000v1.eUnits.kgf_mm_C)
 
                 Dim TeklaInfoPropFrames As New InfoSTRU.InfoDB_PropFrames
                 'get names list
@@ -1042,7 +1042,7 @@ Namespace BIMLINK.Export
             Dim lisSect1 As New List(Of Info_PropArea)
             Dim lisSect2 As New SortedDictionary(Of String,
                                                     Info_PropArea)
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(SAP2000v1.eUnits.kgf_mm_C)
             ret = CSiReader.Model.PropArea.GetNameList(mynameListObj.NumberOfElements,
                                                        mynameListObj.MyNames)
             If ret.Equals(0) Then
@@ -1080,7 +1080,7 @@ Namespace BIMLINK.Export
             Dim mynameListObj As New NameListCounter
             Dim lisSect1 As New List(Of Info_PropArea)
 
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(SAP2000v1.eUnits.kgf_mm_C)
             ret = CSiReader.Model.PropArea.GetNameList(mynameListObj.NumberOfElements,
                                                        mynameListObj.MyNames)
             If ret.Equals(0) Then
@@ -1122,7 +1122,7 @@ Namespace BIMLINK.Export
             Dim mynameListObj As New NameListCounter
             Dim listofLSect As New SortedDictionary(Of String, Info_PropArea)
 
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(CSiBridge1.eUnits.kgf_mm_C)
             Me.LabelInfoWork.Text = "Reading Horizontal Shells from CSi"
             ret = CSiReader.Model.PropArea.GetNameList(mynameListObj.NumberOfElements,
                                                        mynameListObj.MyNames)
@@ -1160,7 +1160,7 @@ Namespace BIMLINK.Export
             Dim ret As Integer
             Dim mynameListObj As New NameListCounter
 
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(CSiBridge1.eUnits.kgf_mm_C)
             Me.LabelInfoWork.Text = "Reading Vertical Shells from CSi"
             ret = CSiReader.Model.PropArea.GetNameList(mynameListObj.NumberOfElements,
                                                        mynameListObj.MyNames)
@@ -1434,7 +1434,7 @@ Namespace BIMLINK.Export
 #Region "PointObjects"
 
         Public Sub CreateDBInfPoints(CSiReader As CRead_CSiEtabs)
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(ETABSv1.eUnits.kgf_mm_C)
             Dim TeklaInfoPoints As New Info_DB_PointObjects
             'model base points
             Dim ret As Integer = CSiReader.Model.PointObj.GetAllPoints(TeklaInfoPoints.NumberNames,
@@ -1453,7 +1453,7 @@ Namespace BIMLINK.Export
         End Sub
         Public Sub CreateDBInfPoints(CSiReader As CRead_CSiSAP2000)
             'SAP/ NO READ LOCALS
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(SAP2000v1.eUnits.kgf_mm_C)
             Dim TeklaInfoPoints As New SortedDictionary(Of String, Info_Point)
 
             Dim myInfoPoints As New Info_DB_PointObjects
@@ -1479,7 +1479,7 @@ Namespace BIMLINK.Export
 
         End Sub
         Public Sub CreateDBInfPoints(CSiReader As Import.CRead_CSiBridge)
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(CSiBridge1.eUnits.kgf_mm_C)
             Dim ret As Integer
             Dim TeklaInfoPoints As New SortedDictionary(Of String, Info_Point)
             Dim myInfoPoints As New Info_DB_PointObjects
@@ -1507,7 +1507,7 @@ Namespace BIMLINK.Export
 
 #Region "FrameObjects"
         Public Sub CreateDBFrameObj(CSiReader As CRead_CSiEtabs)
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(ETABSv1.eUnits.kgf_mm_C)
             Dim TeklaInfoFrameObjs As New Info_DB_FrameObjects
             Dim ret As Integer = CSiReader.Model.FrameObj.GetAllFrames(TeklaInfoFrameObjs.NumberNames,
                                                        TeklaInfoFrameObjs.MyName,
@@ -1547,7 +1547,7 @@ Namespace BIMLINK.Export
                 Dim ret As Integer = -1
 
                 Dim framesSAP As New SortedDictionary(Of String, Info_FrameObject)
-                CSiReader.Model.SetPresentUnits(7)
+                CSiReader.Model.SetPresentUnits(SAP2000v1.eUnits.kgf_mm_C)
 
                 'FILL ALL
                 CSiReader.FILL_DataBase_Info_FrameObjects()
@@ -1568,7 +1568,7 @@ Namespace BIMLINK.Export
                 Dim ret As Integer = -1
 
                 Dim framesBridge As New SortedDictionary(Of String, Info_FrameObject)
-                CSiReader.Model.SetPresentUnits(7)
+                CSiReader.Model.SetPresentUnits(CSiBridge1.eUnits.kgf_mm_C)
 
                 'FILL ALL
                 CSiReader.FILL_DataBase_Info_FrameObjects()
@@ -1592,7 +1592,7 @@ Namespace BIMLINK.Export
         Public Sub CreateDBAreaObj(CSiReader As CRead_CSiEtabs)
 
             Dim ret As Integer = -1
-            CSiReader.Model.SetPresentUnits(7)
+            CSiReader.Model.SetPresentUnits(ETABSv1.eUnits.kgf_mm_C)
             Dim TeklaInfoAreaObjects As New Info_DB_AreaObjects
             Dim ret2 = CSiReader.Model.AreaObj.GetAllAreas(TeklaInfoAreaObjects.NumberNames,
                                                       TeklaInfoAreaObjects.MyName,
@@ -1621,7 +1621,7 @@ Namespace BIMLINK.Export
             Try
                 Dim ret As Integer = -1
 
-                CSiReader.Model.SetPresentUnits(7)
+                CSiReader.Model.SetPresentUnits(SAP2000v1.eUnits.kgf_mm_C)
 
                 Dim sortedlist As New SortedDictionary(Of String, Info_AreaObject)
 
@@ -1686,7 +1686,7 @@ Namespace BIMLINK.Export
             Try
                 Dim ret As Integer = -1
 
-                CSiReader.Model.SetPresentUnits(7)
+                CSiReader.Model.SetPresentUnits(CSiBridge1.eUnits.kgf_mm_C)
 
                 Dim sortedlist As New SortedDictionary(Of String, Info_AreaObject)
 
