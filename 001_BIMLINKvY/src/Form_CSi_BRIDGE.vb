@@ -141,8 +141,8 @@ Public Class Form_CSi_BRIDGE
         ' Me.Tag holds the designer string with its surrounding quote characters, so the title
         ' must equal that quoted text filled with "TEKLA" and "CSIBRIDGE", as the main window
         ' sets it. Any other title, including the designer default, runs the CSi count instead.
-        Dim MYSttringFORtekla As String = String.Format(Me.Tag, "TEKLA", "CSIBRIDGE")
-        If Me.Text.Equals(MYSttringFORtekla) Then
+        Dim teklaTitle As String = String.Format(Me.Tag, "TEKLA", "CSIBRIDGE")
+        If Me.Text.Equals(teklaTitle) Then
             UPDATE_AFFTER_SHOWN_CountElementsTEKLA()
         Else
             UPDATE_AFFTER_SHOWN_CountElements()

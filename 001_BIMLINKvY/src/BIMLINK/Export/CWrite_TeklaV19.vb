@@ -2725,7 +2725,7 @@ Namespace BIMLINK.Export
 
             Debug.Assert(Me.MySORD_AreaObj.Count > 0)
             Debug.Assert(Me.MySORD_DB_Points.Count > 0)
-            Dim lisoGLOBmyPlates As New List(Of Tekla.Structures.Model.ContourPlate)
+            Dim openingPlates As New List(Of Tekla.Structures.Model.ContourPlate)
 
 
             For Each objname As String In listof_infos
@@ -2756,10 +2756,10 @@ Namespace BIMLINK.Export
                 mycontourplate.CastUnitType = Part.CastUnitTypeEnum.PRECAST
                 'Obj ProfileClass
                 mycontourplate.Class = "12"
-                lisoGLOBmyPlates.Add(mycontourplate)
+                openingPlates.Add(mycontourplate)
             Next
 
-            Return lisoGLOBmyPlates
+            Return openingPlates
 
         End Function
 

@@ -1060,8 +1060,8 @@ Partial Public Class CRead_Tekla2019
     ''' Returns the objects currently selected in the model view, not the whole model.
     ''' </summary>
     Public Function GetSelectedObjects() As ModelObjectEnumerator
-        Dim abimLINPluginPicker As New UI.ModelObjectSelector
-        Return abimLINPluginPicker.GetSelectedObjects
+        Dim objectSelector As New UI.ModelObjectSelector
+        Return objectSelector.GetSelectedObjects
     End Function
 
 
@@ -1280,8 +1280,8 @@ Partial Public Class CRead_Tekla2019
 
         Try
 
-            Dim abimLINPluginPicker As New UI.ModelObjectSelector
-            Dim selection As ModelObjectEnumerator = abimLINPluginPicker.GetSelectedObjects
+            Dim objectSelector As New UI.ModelObjectSelector
+            Dim selection As ModelObjectEnumerator = objectSelector.GetSelectedObjects
 
             Do While selection.MoveNext
                 ' Only objects whose type is exactly ContourPlate count. FLOOR plates hit an empty
