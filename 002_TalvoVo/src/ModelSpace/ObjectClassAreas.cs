@@ -33,15 +33,7 @@ namespace TalvoVo.ModelSpace
                 {
                     foreach (var po_name in i_names)
                     {
-                        // An area whose corners are not all in the points collection, or whose
-                        // name repeats, is left out, and the areas after it are still read.
-                        try
-                        {
-                            sord_AREAS.Add(po_name, new ObjectClassArea(ETA, po_name, m_db_popoints));
-                        }
-                        catch (Exception)
-                        {
-                        }
+                        AddArea(ETA, po_name);
                     }
                 }
 
@@ -56,13 +48,7 @@ namespace TalvoVo.ModelSpace
                     {
                         foreach (var po_name in i_names)
                         {
-                            try
-                            {
-                                sord_AREAS.Add(po_name, new ObjectClassArea(SAP, po_name, m_db_popoints));
-                            }
-                            catch (Exception)
-                            {
-                            }
+                            AddArea(SAP, po_name);
                         }
                     }
                 }
@@ -76,13 +62,7 @@ namespace TalvoVo.ModelSpace
                         {
                             foreach (var po_name in i_names)
                             {
-                                try
-                                {
-                                    sord_AREAS.Add(po_name, new ObjectClassArea(BRI, po_name, m_db_popoints));
-                                }
-                                catch (Exception)
-                                {
-                                }
+                                AddArea(BRI, po_name);
                             }
                         }
                     }
@@ -90,6 +70,20 @@ namespace TalvoVo.ModelSpace
                     {
                     }
                 }
+            }
+        }
+        /// <summary>
+        /// An area whose corners are not all in the points collection, or whose name repeats, is
+        /// left out, and the areas after it are still read.
+        /// </summary>
+        private void AddArea(object m_link, string po_name)
+        {
+            try
+            {
+                sord_AREAS.Add(po_name, new ObjectClassArea(m_link, po_name, m_db_popoints));
+            }
+            catch (Exception)
+            {
             }
         }
     }
