@@ -195,7 +195,7 @@ Partial Public NotInheritable Class CWrite_CSiBridge
             ' puts its value in TAngle and leaves XRYZCoord empty; every other type does the
             ' reverse. Only the first row fills AllVisible and BubbleSize. Example: name "G1",
             ' type X, id "A", value 0 gives "G1,X,A,0,,Primary,Gray8Dark,Yes,End,Yes, 1.25".
-            TableString += name & "," & GridTypes(I) & "," & Ids(I) & "," & If(GridTypes(I) = "T", "," & values(I).ToString, values(I).ToString & ",") & ",Primary,Gray8Dark," & Visibles(I) & "," & BubbleLocs(I) & If(I = 0, ",Yes, 1.25", ",,") & vbNewLine
+            TableString += name & "," & GridTypes(I) & "," & Ids(I) & "," & If(GridTypes(I) = "T", "," & values(I).ToString(System.Globalization.CultureInfo.InvariantCulture), values(I).ToString(System.Globalization.CultureInfo.InvariantCulture) & ",") & ",Primary,Gray8Dark," & Visibles(I) & "," & BubbleLocs(I) & If(I = 0, ",Yes, 1.25", ",,") & vbNewLine
         Next
         Return TableString
     End Function
@@ -217,7 +217,7 @@ Partial Public NotInheritable Class CWrite_CSiBridge
         ' empty piece after it. Row 0 is the header and is scanned too.
         For I = 0 To stablerow.Length - 2
             Dim svalue As String = stablerow(I).Split(split)(indexcompare)
-            If svalue.Contains(search) Then
+            If svalue.Trim(ControlChars.Lf, ControlChars.Cr) = search Then
                 stablerow(I) = stablerow(I).Replace(stablerow(I).Split(split)(indexreturn), replacevalue)
                 TableString = ""
                 For II As Integer = 0 To stablerow.Length - 1
@@ -256,8 +256,10 @@ Partial Public NotInheritable Class CWrite_CSiBridge
             CallResult = Mycsimodel.PropMaterial.AddQuick(Name, eMatType.Concrete, eMatTypeSteel.ASTM_A992_Fy50, eMatTypeConcrete.FC4000NormalWeight, eMatTypeAluminum.AA6061_T6, CType(2, eMatTypeColdFormed), eMatTypeRebar.ASTM_A615Gr60, eMatTypeTendon.ASTM_A416Gr270, "")
             Dim W As Double = 0.0
             Dim M As Double = 0.0
+            Mycsimodel.SetPresentUnits(eUnits.kgf_m_C)
             CallResult = Mycsimodel.PropMaterial.GetWeightAndMass(Name, W, M, 0.0)
             CallResult = Mycsimodel.PropMaterial.SetWeightAndMass(Name, 1, 2500, 0.0)
+            Mycsimodel.SetPresentUnits(eUnits.kgf_mm_C)
 
             CallResult = Mycsimodel.PropMaterial.ChangeName(Name, info.Name)
 
@@ -278,8 +280,10 @@ Partial Public NotInheritable Class CWrite_CSiBridge
             CallResult = Mycsimodel.PropMaterial.AddQuick(Name, eMatType.Steel, eMatTypeSteel.ASTM_A36, eMatTypeConcrete.FC4000NormalWeight, eMatTypeAluminum.AA6061_T6, CType(2, eMatTypeColdFormed), eMatTypeRebar.ASTM_A615Gr60, eMatTypeTendon.ASTM_A416Gr270, "")
             Dim W As Double = 0.0
             Dim M As Double = 0.0
+            Mycsimodel.SetPresentUnits(eUnits.kgf_m_C)
             CallResult = Mycsimodel.PropMaterial.GetWeightAndMass(Name, W, M, 0.0)
             CallResult = Mycsimodel.PropMaterial.SetWeightAndMass(Name, 1, 7849, 0.0)
+            Mycsimodel.SetPresentUnits(eUnits.kgf_mm_C)
 
             CallResult = Mycsimodel.PropMaterial.ChangeName(Name, info.Name)
         Catch ex As Exception
@@ -462,6 +466,7 @@ Partial Public NotInheritable Class CWrite_CSiBridge
             Dim sprop As String = String.Format("TS_{0}_mm", infoarea.SectionProperty.thickness)
             ' Numberofpoints gives how many entries of X, Y and Z make up the polygon.
             mycallresult_int = Mycsimodel.AreaObj.AddByCoord(infoarea.Numberofpoints, infoarea.X, infoarea.Y, infoarea.Z, infoarea.Name, sprop)
+            myresult = mycallresult_int
             ' Only areas that were added move the counter and the bar forward.
             If mycallresult_int = 0 Then
                 count += 1
