@@ -166,6 +166,7 @@ Namespace BIMLINK.Export
                                                                       areacad.Name,
                                                                       myAutoSection)
                 If Me.mycallresult_int = 0 Then
+                    hasSomeError = Me.mycallresult_int
                     count += 1
                     myProgessBar.Value += 1
                     myLabelCounter.Text = String.Format("{0}/{1}", count, num_element)
@@ -173,8 +174,8 @@ Namespace BIMLINK.Export
                 End If
             Next
             RefreshView()
-            ' The return value is -1 whatever happens to the areas. Progress shows only in the
-            ' counter and the bar.
+            ' The return value becomes 0 once any area is added, and stays -1 otherwise. Progress
+            ' shows only in the counter and the bar.
             Return hasSomeError
         End Function
 
@@ -395,7 +396,8 @@ Namespace BIMLINK.Export
         End Function
 
         ''' <summary>
-        ''' NoDesign and Masonry both go to the rebar creator, and unknown types become NoDesign.
+        ''' NoDesign goes to the no-design creator, Masonry goes to the rebar creator, and unknown
+        ''' types become NoDesign.
         ''' Each result is discarded and the loop goes on regardless.
         ''' </summary>
         Public Sub CreateMaterials(ByVal info As List(Of Info_PropMaterial))
@@ -408,7 +410,7 @@ Namespace BIMLINK.Export
                         Case eMatType.Steel
                             Create_NewMaterial_Steel(InfMat)
                         Case eMatType.NoDesign
-                            Create_NewMaterial_Rebar(InfMat)
+                            Create_NewMaterial_NODESIGN(InfMat)
                         Case eMatType.Masonry
                             Create_NewMaterial_Rebar(InfMat)
                         Case Else ' Caso No definido
@@ -448,7 +450,7 @@ Namespace BIMLINK.Export
                 MessageBox.Show(ex.ToString)
             End Try
 
-            Return mycallresult_int
+            Return Me.CallResult
         End Function
 
         Public Sub CreateMaterials(ByVal TeklaReader As Import.CRead_Tekla2019)
@@ -530,8 +532,9 @@ Namespace BIMLINK.Export
 
             Catch ex As Exception
                 MessageBox.Show(ex.ToString)
+                hasSomerror = True
             End Try
-            ' Returns False even when an exception was shown.
+            ' Returns True when an exception was shown.
             Return hasSomerror
         End Function
 
@@ -623,9 +626,10 @@ Namespace BIMLINK.Export
 
             Catch ex As Exception
                 MessageBox.Show(ex.ToString)
+                hasSomerror = True
             End Try
-            ' Returns False whatever the outcome. Success or failure appears only in the label
-            ' text.
+            ' Returns True when an exception was shown. Otherwise success or failure appears only
+            ' in the label text.
             Return hasSomerror
         End Function
 
@@ -774,7 +778,7 @@ Namespace BIMLINK.Export
             For i = 0 To pointFields.Length - 2
                 Dim currentLine() As String = pointFields(i).Split(split)
                 Dim compString As String = currentLine(cellToChangeIndex)
-                If compString.Contains(search) Then
+                If compString.Trim(ControlChars.Lf, ControlChars.Cr) = search Then
                     ' Replace swaps every occurrence of the old cell text in this row, not only
                     ' the text in the target column.
                     pointFields(i) = pointFields(i).Replace(pointFields(i).Split(split)(cellToReturnIndex), replacevalue)
@@ -873,9 +877,7 @@ Namespace BIMLINK.Export
                         GridTypes As String(), Ids As String(), values As Double(), BubbleLocs As String(), Visibles As String()) As String
 
             For i = 0 To GridTypes.Length - 1
-                ' values(i).ToString follows the current culture. A decimal comma would add a
-                ' column to this comma-separated row.
-                TableString = TableString + name + "," + GridTypes(i) + "," + Ids(i) + "," + If(GridTypes(i) = "T (Cylindrical)", "," + values(i).ToString + ",,,,,", values(i).ToString + ",,,,,,") + BubbleLocs(i) + "," + Visibles(i) + Microsoft.VisualBasic.vbCrLf
+                TableString = TableString + name + "," + GridTypes(i) + "," + Ids(i) + "," + If(GridTypes(i) = "T (Cylindrical)", "," + values(i).ToString(Globalization.CultureInfo.InvariantCulture) + ",,,,,", values(i).ToString(Globalization.CultureInfo.InvariantCulture) + ",,,,,,") + BubbleLocs(i) + "," + Visibles(i) + Microsoft.VisualBasic.vbCrLf
             Next
             Return TableString
         End Function
@@ -916,7 +918,7 @@ Namespace BIMLINK.Export
             For i = 0 To GridTypes.Length - 1
                 ' General lines leave two fields empty, then give the start point X1,Y1 and end
                 ' point X2,Y2 of each line.
-                TableString = TableString + name + "," + GridTypes(i) + "," + Ids(i) + ",,," + X1(i).ToString + "," + Y1(i).ToString + "," + X2(i).ToString + "," + Y2(i).ToString + "," + BubbleLocs(i) + "," + Visibles(i) + Microsoft.VisualBasic.vbCrLf
+                TableString = TableString + name + "," + GridTypes(i) + "," + Ids(i) + ",,," + X1(i).ToString(Globalization.CultureInfo.InvariantCulture) + "," + Y1(i).ToString(Globalization.CultureInfo.InvariantCulture) + "," + X2(i).ToString(Globalization.CultureInfo.InvariantCulture) + "," + Y2(i).ToString(Globalization.CultureInfo.InvariantCulture) + "," + BubbleLocs(i) + "," + Visibles(i) + Microsoft.VisualBasic.vbCrLf
             Next
             Return TableString
         End Function
