@@ -114,6 +114,7 @@ Namespace BIMLINK.Export
                 ' No units are set in this method, so X, Y and Z are read in whatever units are
                 ' present in the model.
                 mycallresult_int = Mycsimodel.AreaObj.AddByCoord(area.Numberofpoints, area.X, area.Y, area.Z, area.Name, Sect, UserName:="", CSys:="Global")
+                mycallresult = mycallresult_int
                 If mycallresult_int = 0 Then
                     ii = ii + 1
                     myProgessBar.Value += 1
@@ -136,6 +137,7 @@ Namespace BIMLINK.Export
                 mycallresult_int = Mycsimodel.AreaObj.AddByCoord(area.Numberofpoints, area.X, area.Y, area.Z, area.Name, Sect, UserName:="", CSys:="Global")
                 ' GetGUID writes the program's GUID for the new area back into area.GUID.
                 mycallresult_int = Mycsimodel.AreaObj.GetGUID(area.Name, area.GUID)
+                mycallresult = mycallresult_int
             Next
             Mycsimodel.View.RefreshView()
             Return mycallresult
@@ -290,6 +292,7 @@ Namespace BIMLINK.Export
                     'Se Crea la Grilla
                     CreateGridSAP2000(Getmodel, coordsysgrid.Name, coordsysgrid.Xo, coordsysgrid.Yo, coordsysgrid.Zo, 0, 0, 0, False, coordsysgrid.GridLineIDX, coordsysgrid.OrdinateX, coordsysgrid.GridLineIDY, coordsysgrid.OrdinateY, coordsysgrid.GridLineIDZ, coordsysgrid.OrdinateZ)
                 Next
+                res = True
 
 
             Catch ex As Exception
@@ -503,7 +506,7 @@ Namespace BIMLINK.Export
                     name & "," &
                     GridTypes(i) & "," &
                     Ids(i) & "," &
-                    If(GridTypes(i) = "T", "," & values(i).ToString, values(i).ToString() & ",") & "," &
+                    If(GridTypes(i) = "T", "," & values(i).ToString(Global.System.Globalization.CultureInfo.InvariantCulture), values(i).ToString(Global.System.Globalization.CultureInfo.InvariantCulture) & ",") & "," &
                     "Primary" & "," &
                     "Gray8Dark" & "," &
                     Visibles(i) & "," &
@@ -547,11 +550,10 @@ Namespace BIMLINK.Export
             Next
 
             ' The last record is skipped because it follows the final newline. Only the first
-            ' record whose compare field contains the search text is edited. The text matches by
-            ' substring, so "G1" also matches "G10".
+            ' record whose compare field equals the search text, line breaks aside, is edited.
             For i = 0 To records.Length - 2
                 Dim a = records(i).Split(split)(columnIndexToCompare)
-                If a.Contains(search) Then
+                If a.Trim(ControlChars.Lf, ControlChars.Cr) = search Then
                     'Primer cambion a
                     records(i) = records(i).Replace(records(i).Split(split)(columnIndexForNewValue), replacevalue)
 
