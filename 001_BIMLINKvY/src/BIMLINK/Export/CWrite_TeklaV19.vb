@@ -2196,7 +2196,7 @@ Namespace BIMLINK.Export
                 Dim infoFrame As InfoSTRU.Info_FrameObject = Me.MySORD_FrameObj.Item(ObjName)
                 Dim material As String = Me.info_PROFILE_FRAME_AND_MATERIAL.Item(infoFrame.PropFrame)
                 ' As in the beam path, the entry is Nothing when the sections were loaded through
-                ' the InfoDB_PropFrames overload. NonPris_NumberItems below then throws. This
+                ' the InfoDB_PropFrames overload. Such braces are drawn as a single part. This
                 ' function has no Try of its own.
                 Dim infoPropFrame As Info_PropFrame = Me.SORD_PROPfFRAMES.Item(infoFrame.PropFrame)
 
@@ -2204,7 +2204,7 @@ Namespace BIMLINK.Export
 
                 Dim ListOfFrameParts As New List(Of Tekla.Structures.Model.Beam)
 
-                ' Segmented braces follow the same split as beams, but with absolute lengths.
+                ' Segmented braces follow the same split as beams.
                 If infoPropFrame.NonPris_NumberItems > 0 Then
 
                     Dim nonPrisPosListX As New List(Of Double)
@@ -2258,10 +2258,11 @@ Namespace BIMLINK.Export
                         Dim ht As Double = (x1 * x1 + y1 * y1 + z1 * z1) ^ 0.5
 
                         'find maximun length fot each piece in point
-                        Dim PartLoc As Double = infoPropFrame.NonPris_MyLength(pos) * 1000
-                        ' When both end points coincide, ht is zero. Double division does not
-                        ' throw in that case, and the point coordinates below become NaN.
-                        Dim ATotalLoc As Double = PartLoc / ht
+                        Dim PartLoc As Double = infoPropFrame.NonPris_MyLength(pos)
+                        ' Each piece takes its share of the summed segment lengths, so the last
+                        ' piece ends on the frame end whatever unit the lengths use.
+                        Dim TotalLoc As Double = infoPropFrame.NonPris_MyLength.Sum
+                        Dim ATotalLoc As Double = PartLoc / TotalLoc
 
                         PO2 = New Tekla.Structures.Geometry3d.Point(PO1.X + ATotalLoc * x1,
                                                                     PO1.Y + y1 * ATotalLoc,
@@ -2350,6 +2351,7 @@ Namespace BIMLINK.Export
                         mycontPlate.SetUserProperty("ID_SOFT", "BIM-LINK-Exchange")
                         mycontPlate.SetUserProperty("ID_DVLPR", "JOHN DOE")
                         mycontPlate.Finish = "BIM-LINK-CSI"
+                        mycontPlate.Modify()
                         myProgessBar.Value = contr
                         myLabelCounter.Text = $"{contr}/{cont}"
 
