@@ -640,7 +640,9 @@ Namespace BIMLINK.Import
                 Case SAP2000v1.eFramePropType.Auto
                     Flag_CallResult = Mycsimodel.PropFrame.GetAutoSelectSteel(SINFO.Name, SINFO.Auto_NumberItems, SINFO.Auto_SectNames, SINFO.Auto_StartSection, SINFO.Notes, SINFO.GUID)
                     If Flag_CallResult.Equals(0) Then
-                        ReadProfile_STEEL_HOTROLLED(frametype, SINFO.Auto_StartSection, DynamicName)
+                        Dim StartType As SAP2000v1.eFramePropType
+                        Flag_CallResult = Mycsimodel.PropFrame.GetTypeOAPI(SINFO.Auto_StartSection, StartType)
+                        If Flag_CallResult.Equals(0) Then ReadProfile_STEEL_HOTROLLED(StartType, SINFO.Auto_StartSection, DynamicName)
                     End If
 
                 ' General and Trapezoidal sections get a fixed name without reading the model.
@@ -703,7 +705,7 @@ Namespace BIMLINK.Import
                 Case SAP2000v1.eFramePropType.Cold_C : mycallresult_int = Get_Cold_C(SINFO) : DynamicName = Get_Cold_C("", SINFO)
                 Case SAP2000v1.eFramePropType.Cold_L
                     Flag_CallResult = Mycsimodel.PropFrame.GetColdL(SINFO.Name, SINFO.FileName, SINFO.Matprop, SINFO.T3, SINFO.Thickness, SINFO.Radius, SINFO.LipDepth, SINFO.Color, SINFO.Notes, SINFO.GUID)
-                    If Flag_CallResult.Equals(0) Then DynamicName = String.Format("L{0}*{0}*{1}", SINFO.T3, SINFO.TF)
+                    If Flag_CallResult.Equals(0) Then DynamicName = String.Format("L{0}*{0}*{1}", SINFO.T3, SINFO.Thickness)
                 Case Else
                     DynamicName = "PL20*3"
             End Select
@@ -891,8 +893,10 @@ Namespace BIMLINK.Import
                 Case SAP2000v1.eFramePropType.Auto
                     Flag_CallResult = Mycsimodel.PropFrame.GetAutoSelectSteel(InfoX.Name, InfoX.Auto_NumberItems, InfoX.Auto_SectNames, InfoX.Auto_StartSection, InfoX.Notes, InfoX.GUID)
                     If Flag_CallResult.Equals(0) Then
-                        ReadProfile_STEEL_HOTROLLED_FASTER(InfoX)
-                        ProfileString_Dyn = InfoX.ProfileString_DYNAMIC
+                        Dim StartInfo As New Info_PropFrame With {.Name = InfoX.Auto_StartSection}
+                        Mycsimodel.PropFrame.GetTypeOAPI(StartInfo.Name, StartInfo.FramePropType_SAP20)
+                        ReadProfile_STEEL_HOTROLLED_FASTER(StartInfo)
+                        ProfileString_Dyn = StartInfo.ProfileString_DYNAMIC
                     End If
                 Case SAP2000v1.eFramePropType.General : ProfileString_Dyn = "10*10"
                 Case SAP2000v1.eFramePropType.Trapezoidal : ProfileString_Dyn = "10*10"
@@ -955,7 +959,7 @@ Namespace BIMLINK.Import
                 Case SAP2000v1.eFramePropType.Cold_C : mycallresult_int = Get_Cold_C(InfoX) : ProfileString_Dyn = Get_Cold_C("", InfoX)
                 Case SAP2000v1.eFramePropType.Cold_L
                     Flag_CallResult = Mycsimodel.PropFrame.GetColdL(InfoX.Name, InfoX.FileName, InfoX.Matprop, InfoX.T3, InfoX.Thickness, InfoX.Radius, InfoX.LipDepth, InfoX.Color, InfoX.Notes, InfoX.GUID)
-                    If Flag_CallResult.Equals(0) Then ProfileString_Dyn = String.Format("L{0}*{0}*{1}", InfoX.T3, InfoX.TF)
+                    If Flag_CallResult.Equals(0) Then ProfileString_Dyn = String.Format("L{0}*{0}*{1}", InfoX.T3, InfoX.Thickness)
                 Case Else
                     ProfileString_Dyn = "PL50*5"
             End Select
