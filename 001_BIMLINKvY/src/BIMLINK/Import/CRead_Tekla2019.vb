@@ -1140,7 +1140,7 @@ Partial Public Class CRead_Tekla2019
         ArrOFElements.Reset()
         Try
 
-            Dim resultbeams_filtered_type As List(Of PolyBeam) = Get_Filtered_PolyBeams(ArrOFElements)
+            Dim resultbeams_filtered_type As List(Of PolyBeam) = (From m As PolyBeam In Get_Filtered_PolyBeams(ArrOFElements) Where m.Type = selector).ToList
             OFrameinfo = GetInfoFrameObject_Transformed(resultbeams_filtered_type)
 
         Catch ex As Exception
@@ -1157,9 +1157,18 @@ Partial Public Class CRead_Tekla2019
 
             Dim cpalarra As List(Of ContourPlate) = Get_Filtered_ContourPlates(ArrOFElements)
 
-            ' The areas come from the plates currently selected in the model view, filtered by
+            ' The areas come from the plates passed in, filtered by
             ' selector.
-            OAreasInfo = Get_sINFO_TRANSFORMED_FROM_CPLATECLASS_SELECTOR_BYTYPE(selector)
+            For Each cp As ContourPlate In cpalarra
+                If cp.Type = selector Then
+                    Select Case selector
+                        Case ContourPlate.ContourPlateTypeEnum.SLAB
+                            OAreasInfo.Add(Get_sINFO_TRANSFORMED_FROM_CPLATECLASS_SLAB(cp))
+                        Case ContourPlate.ContourPlateTypeEnum.PLATE
+                            OAreasInfo.Add(Get_sINFO_TRANSFORMED_FROM_CPLATECLASS_PLATE(cp))
+                    End Select
+                End If
+            Next
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
@@ -1656,7 +1665,7 @@ Partial Public Class CRead_Tekla2019
 
                 infoGRid.Xo = gridtekla.Origin.X
                 infoGRid.Yo = gridtekla.Origin.Y
-                infoGRid.RZ = gridtekla.Origin.Z
+                infoGRid.Zo = gridtekla.Origin.Z
 
                 infoGRid.GridLineIDX = gridtekla.LabelX.Split
                 infoGRid.GridLineIDY = gridtekla.LabelY.Split
