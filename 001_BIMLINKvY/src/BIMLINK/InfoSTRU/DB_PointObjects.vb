@@ -44,8 +44,8 @@ Namespace BIMLINK.InfoSTRU
             Dim IsEqualX As Boolean = Me.X.Equals(P2.X)
             Dim IsEqualY As Boolean = Me.Y.Equals(P2.Y)
             Dim IsEqualZ As Boolean = Me.Z.Equals(P2.Z)
-            ' Only Z decides the result, so two identical points also give True.
-            If IsEqualZ.Equals(True) Then Resp = True
+            ' Z must match and at least one of X or Y must differ, so two identical points give False.
+            If IsEqualZ.Equals(True) And (IsEqualX.Equals(False) Or IsEqualY.Equals(False)) Then Resp = True
             Return Resp
         End Function
         ''
