@@ -35,13 +35,13 @@ Namespace BIMLINK.InfoSTRU
         Private Sub FILL_SORD_LABELS()
             '  option = 1  TYPE_NAME
             '  option = 2   TYPE_Label_NAME
-            Me.Code_type_name = New List(Of String)
+            Me.Code_type_LABEL_name = New List(Of String)
             Me.SORD_BY_TYPE_AND_NAME_AND_LABEL_VS_NAME = New SortedDictionary(Of String, String)
             'SORT by key so that a linear query resulting in drawing order can be realised
             For iCount = 0 To Me.NumberOfNames - 1
                 '        2_P_SECTION_2
                 Dim Code_type_prop_name As String = String.Format("{0}_{1}_{2}", Me.ElementsType(iCount), Me.MyLabels(iCount).Substring(0, 1), Me.MyNames(iCount))
-                Me.Code_type_name.Add(Code_type_prop_name)
+                Me.Code_type_LABEL_name.Add(Code_type_prop_name)
                 Me.SORD_BY_TYPE_AND_NAME_AND_LABEL_VS_NAME.Add(Code_type_prop_name, Me.MyNames(iCount))
             Next
         End Sub
