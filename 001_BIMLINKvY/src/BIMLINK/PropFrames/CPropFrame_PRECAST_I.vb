@@ -44,9 +44,9 @@ Namespace BIMLINK.PropFrames
         End Sub
 
         Public Function Set_PropFrame(csimodel As ETABSv1.cSapModel) As Integer
-            ' ETABS receives a plain I-section: both flanges b wide, top flange f + e1 thick,
-            ' bottom flange c + d thick, web bw.
-            Dim myRet = csimodel.PropFrame.SetISection(Me.ProfileName, Me.ProfileMat, Me.hh, Me.b, Me.f + Me.e1, Me.bw, Me.b, Me.c + Me.d, 135, "I PRECAST CONCRETE SECTION", "")
+            ' ETABS receives a plain I-section: top flange g wide and f + e1 thick,
+            ' bottom flange b wide and c + d thick, web bw.
+            Dim myRet = csimodel.PropFrame.SetISection(Me.ProfileName, Me.ProfileMat, Me.hh, Me.g, Me.f + Me.e1, Me.bw, Me.b, Me.c + Me.d, 135, "I PRECAST CONCRETE SECTION", "")
             Return myRet
         End Function
         Public Function Set_PropFrame(csimodel As SAP2000v1.cSapModel) As Integer
@@ -56,7 +56,7 @@ Namespace BIMLINK.PropFrames
             ' as {bw, bw}; the profile name is also passed as the notes.
             myRet = csimodel.PropFrame.SetPrecastI_1(Me.ProfileName, Me.ProfileMat, {Me.g, Me.b, 0, 0}, {Me.hh, Me.e1, Me.f, 0, Me.c, Me.d, 0}, {Me.bw, Me.bw}, Me.ch, 25, Me.ProfileName, "")
 
-            myRet = csimodel.PropFrame.GetPrecastI_1("FSEC2", Me.FileName, Me.ProfileMat, Me.BBB, Me.DDD, Me.TTT, Me.c, Me.Color, Me.Notes, Me.GUID)
+            myRet = csimodel.PropFrame.GetPrecastI_1(Me.ProfileName, Me.FileName, Me.ProfileMat, Me.BBB, Me.DDD, Me.TTT, Me.ch, Me.Color, Me.Notes, Me.GUID)
 
             myRet = csimodel.PropFrame.SetPrecastI_1(Me.ProfileName, Me.ProfileMat, {Me.g, Me.b, 0, 0}, {Me.hh, Me.e1, Me.f, 0, Me.c, Me.d, 0}, {Me.bw, Me.bw}, Me.ch, 25, Me.ProfileName, "")
 
@@ -77,17 +77,17 @@ Namespace BIMLINK.PropFrames
             Return myRet
         End Function
         Public Function Get_PropFrame(csimodel As SAP2000v1.cSapModel) As Integer
-            Dim myRet = csimodel.PropFrame.GetPrecastI_1(Me.ProfileName, Me.FileName, Me.ProfileMat, Me.BBB, Me.DDD, Me.TTT, Me.c, Me.Color, Me.Notes, Me.GUID)
+            Dim myRet = csimodel.PropFrame.GetPrecastI_1(Me.ProfileName, Me.FileName, Me.ProfileMat, Me.BBB, Me.DDD, Me.TTT, Me.ch, Me.Color, Me.Notes, Me.GUID)
 
             Return myRet
         End Function
         Public Function Get_PropFrame(csimodel As CSiBridge1.cSapModel) As Integer
-            Dim myRet = csimodel.PropFrame.GetPrecastI_1(Me.ProfileName, Me.FileName, Me.ProfileMat, Me.BBB, Me.DDD, Me.TTT, Me.c, Me.Color, Me.Notes, Me.GUID)
+            Dim myRet = csimodel.PropFrame.GetPrecastI_1(Me.ProfileName, Me.FileName, Me.ProfileMat, Me.BBB, Me.DDD, Me.TTT, Me.ch, Me.Color, Me.Notes, Me.GUID)
 
             Return myRet
         End Function
         Public Function Get_PropFrame(csimodel As CSiAPIv1.cSapModel) As Integer
-            Dim myRet = csimodel.PropFrame.GetPrecastI_1(Me.ProfileName, Me.FileName, Me.ProfileMat, Me.BBB, Me.DDD, Me.TTT, Me.c, Me.Color, Me.Notes, Me.GUID)
+            Dim myRet = csimodel.PropFrame.GetPrecastI_1(Me.ProfileName, Me.FileName, Me.ProfileMat, Me.BBB, Me.DDD, Me.TTT, Me.ch, Me.Color, Me.Notes, Me.GUID)
 
             Return myRet
         End Function
