@@ -22,7 +22,7 @@ Namespace BIMLINK.PropFrames
         ''' </summary>
         Protected Const NAME_DYNAMIC_CONCRETE_RECTANGLE As String = "{0}*{1}"
         Protected Const NAME_DYNAMIC_FILLED_CONCRETE_RECTANGLE As String = "B_WLD_F{0}*{1}*{2}*{3}"
-        Protected Const NAME_DYNAMIC_CONCRETE_L As String = "BL_{0}-{1}-(2)-(3)"
+        Protected Const NAME_DYNAMIC_CONCRETE_L As String = "BL_{0}-{1}-{2}-{3}"
         Protected Const NAME_DYNAMIC_CONCRETE_CROSS As String = "RCDX{0}*{1}-{2}*{3}*{4}"
         Protected Const NAME_DYNAMIC_CONCRETE_BOX As String = "P{0}*{1}*{2}"
         Protected Const NAME_DYNAMIC_CONCRETE_PIPE As String = "PD{0}*{1}"
