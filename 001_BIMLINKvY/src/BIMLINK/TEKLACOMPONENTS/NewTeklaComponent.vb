@@ -179,7 +179,7 @@ Public Class cTeklaComponent67
     ''' </summary>
     Public Property rebarInfo As sInfo_Component67
     Public Overrides Sub Set_AttributeValues(ByRef COMP67 As Component)
-        COMP67.Number = 30000018
+        COMP67.Number = 30000067
         COMP67.LoadAttributesFromFile("standard")
 
         COMP67.SetAttribute("min_hole_size", CDbl(Integer.MinValue))
