@@ -26,7 +26,7 @@ Public Structure sTeklaPoints
         NewsTeklaPoints.P2 = New Tekla.Structures.Geometry3d.Point(solidbeam.MinimumPoint.X, solidbeam.MaximumPoint.Y, solidbeam.MaximumPoint.Z)
         NewsTeklaPoints.P3 = New Tekla.Structures.Geometry3d.Point(solidbeam.MinimumPoint.X, solidbeam.MinimumPoint.Y, solidbeam.MaximumPoint.Z)
         NewsTeklaPoints.P4 = New Tekla.Structures.Geometry3d.Point(solidbeam.MinimumPoint.X, solidbeam.MinimumPoint.Y, solidbeam.MinimumPoint.Z)
-        NewsTeklaPoints.P5 = New Tekla.Structures.Geometry3d.Point(solidbeam.MinimumPoint.X, solidbeam.MinimumPoint.Y, solidbeam.MinimumPoint.Z)
+        NewsTeklaPoints.P5 = New Tekla.Structures.Geometry3d.Point(solidbeam.MinimumPoint.X, solidbeam.MaximumPoint.Y, solidbeam.MinimumPoint.Z)
         ' The polygon gets its own Point objects, so later edits to P1..P5 do not move the
         ' outline.
         Dim poligonstirrup = New Polygon()
@@ -34,7 +34,7 @@ Public Structure sTeklaPoints
         Dim pointpol2 = New Tekla.Structures.Geometry3d.Point(solidbeam.MinimumPoint.X, solidbeam.MaximumPoint.Y, solidbeam.MaximumPoint.Z)
         Dim pointpol3 = New Tekla.Structures.Geometry3d.Point(solidbeam.MinimumPoint.X, solidbeam.MinimumPoint.Y, solidbeam.MaximumPoint.Z)
         Dim pointpol4 = New Tekla.Structures.Geometry3d.Point(solidbeam.MinimumPoint.X, solidbeam.MinimumPoint.Y, solidbeam.MinimumPoint.Z)
-        Dim pointpol5 = New Tekla.Structures.Geometry3d.Point(solidbeam.MinimumPoint.X, solidbeam.MinimumPoint.Y, solidbeam.MinimumPoint.Z)
+        Dim pointpol5 = New Tekla.Structures.Geometry3d.Point(solidbeam.MinimumPoint.X, solidbeam.MaximumPoint.Y, solidbeam.MinimumPoint.Z)
 
         poligonstirrup.Points.Add(pointpol1)
         poligonstirrup.Points.Add(pointpol2)
