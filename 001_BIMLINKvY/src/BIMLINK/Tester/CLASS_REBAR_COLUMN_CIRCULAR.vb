@@ -42,19 +42,21 @@ Namespace BIMLINK.Tester
                     Dim CONSTRAINTS_PASSED4 As Boolean = Object.Equals(CASTUNIT_TYPE, DirectCast(DirectCast(OBJECTS_ENUMERATOR.Current, Beam), Part).CastUnitType)
                     Dim CONSTRAINTS_PASSED5 As Boolean = Object.Equals("D", DirectCast(DirectCast(OBJECTS_ENUMERATOR.Current, Beam), Part).Profile.ProfileString.Substring(0, 1))
 
-                    Dim BEAM_FOR_REBAR_COLUMN As Beam = DirectCast(OBJECTS_ENUMERATOR.Current, Beam)
-                    Dim COMPONENT As Tekla.Structures.Model.Component = New Tekla.Structures.Model.Component
-                    COMPONENT.Number = COMPONENT_NUMBER ' REINFORCMENT COMPONENT
-                    COMPONENT.LoadAttributesFromFile(FILENAME_ATTRIBUTE_BASE)
+                    If CONSTRAINTS_PASSED2 AndAlso CONSTRAINTS_PASSED3 AndAlso CONSTRAINTS_PASSED4 AndAlso CONSTRAINTS_PASSED5 Then
+                        Dim BEAM_FOR_REBAR_COLUMN As Beam = DirectCast(OBJECTS_ENUMERATOR.Current, Beam)
+                        Dim COMPONENT As Tekla.Structures.Model.Component = New Tekla.Structures.Model.Component
+                        COMPONENT.Number = COMPONENT_NUMBER ' REINFORCMENT COMPONENT
+                        COMPONENT.LoadAttributesFromFile(FILENAME_ATTRIBUTE_BASE)
 
-                    Dim comp_in As ComponentInput = New ComponentInput()
-                    comp_in.AddInputObject(BEAM_FOR_REBAR_COLUMN)
+                        Dim comp_in As ComponentInput = New ComponentInput()
+                        comp_in.AddInputObject(BEAM_FOR_REBAR_COLUMN)
 
-                    COMPONENT.SetComponentInput(comp_in)
-                    COMPONENT.Insert()
-                    ' Committed per object, so components inserted before a failure stay in the
-                    ' model.
-                    myTeklaModel.CommitChanges()
+                        COMPONENT.SetComponentInput(comp_in)
+                        COMPONENT.Insert()
+                        ' Committed per object, so components inserted before a failure stay in the
+                        ' model.
+                        myTeklaModel.CommitChanges()
+                    End If
 
                 End While
 
