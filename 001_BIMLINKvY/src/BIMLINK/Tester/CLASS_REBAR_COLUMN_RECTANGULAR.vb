@@ -51,6 +51,7 @@ Namespace BIMLINK.Tester
                 Dim CONSTRAINTS_PASSED4 As Boolean = Object.Equals(CASTUNIT_TYPE, DirectCast(DirectCast(OBJECTS_ENUMERATOR.Current, Beam), Part).CastUnitType)
                 ' Substring(0, 1) throws when the profile string is empty.
                 Dim CONSTRAINTS_PASSED5 As Boolean = Object.Equals("D", DirectCast(DirectCast(OBJECTS_ENUMERATOR.Current, Beam), Part).Profile.ProfileString.Substring(0, 1))
+                If Not (CONSTRAINTS_PASSED AndAlso CONSTRAINTS_PASSED2 AndAlso CONSTRAINTS_PASSED3 AndAlso CONSTRAINTS_PASSED4) Then Continue While
 
                 Local_STRUCTURAL_PANEL = OBJECTS_ENUMERATOR.Current
                 NEW_CONNECTOR = New Tekla.Structures.Model.Component
