@@ -39,9 +39,9 @@ Namespace BIMLINK.Tester
 
             '<---------------------------------- SET SELECTION FILTERS ACCORDING TO AUTHORIZED CLASSES ---------------------------------->
             Dim CONSTRAINTS_PASSED As Boolean = Object.Equals(MAXELEMENTS, OBJECTS_ENUMERATOR.GetSize)
-            Dim CONSTRAINTS_PASSED2 As Boolean = Object.Equals(FULLNAME_CLASS, OBJECTS_ENUMERATOR.Current.GetType().FullName)
-            Dim CONSTRAINTS_PASSED3 As Boolean = Object.Equals(BEAM_TYPE_ENUM, DirectCast(OBJECTS_ENUMERATOR.Current, MODELESTRUCTURAL.ContourPlate).Type)
-            Dim CONSTRAINTS_PASSED4 As Boolean = Object.Equals(CASTUNIT_TYPE, DirectCast(DirectCast(OBJECTS_ENUMERATOR.Current, MODELESTRUCTURAL.ContourPlate), MODELESTRUCTURAL.Part).CastUnitType)
+            Dim CONSTRAINTS_PASSED2 As Boolean = OBJECTS_ENUMERATOR.Current IsNot Nothing AndAlso Object.Equals(FULLNAME_CLASS, OBJECTS_ENUMERATOR.Current.GetType().FullName)
+            Dim CONSTRAINTS_PASSED3 As Boolean = TypeOf OBJECTS_ENUMERATOR.Current Is MODELESTRUCTURAL.ContourPlate AndAlso Object.Equals(BEAM_TYPE_ENUM, DirectCast(OBJECTS_ENUMERATOR.Current, MODELESTRUCTURAL.ContourPlate).Type)
+            Dim CONSTRAINTS_PASSED4 As Boolean = TypeOf OBJECTS_ENUMERATOR.Current Is MODELESTRUCTURAL.ContourPlate AndAlso Object.Equals(CASTUNIT_TYPE, DirectCast(DirectCast(OBJECTS_ENUMERATOR.Current, MODELESTRUCTURAL.ContourPlate), MODELESTRUCTURAL.Part).CastUnitType)
 
             Dim Local_STRUCTURAL_PANEL As MODELESTRUCTURAL.ContourPlate
             Dim COMPONENT As MODELESTRUCTURAL.Component
