@@ -40,18 +40,22 @@ Namespace BIMLINK.Tester
 
             '<---------------------------------- SET SELECTION FILTERS ACCORDING TO AUTHORIZED CLASSES ---------------------------------->
             Dim CONSTRAINTS_PASSED As Boolean = Object.Equals(MAXELEMENTS, OBJECTS_ENUMERATOR.GetSize)
-            Dim CONSTRAINTS_PASSED2 As Boolean = Object.Equals(FULLNAME_CLASS, OBJECTS_ENUMERATOR.Current.GetType().FullName)
-            Dim CONSTRAINTS_PASSED3 As Boolean = Object.Equals(BEAM_TYPE_ENUM, DirectCast(OBJECTS_ENUMERATOR.Current, MODELESTRUCTURAL.ContourPlate).Type)
-            Dim CONSTRAINTS_PASSED4 As Boolean = Object.Equals(CASTUNIT_TYPE, DirectCast(DirectCast(OBJECTS_ENUMERATOR.Current, MODELESTRUCTURAL.ContourPlate), MODELESTRUCTURAL.Part).CastUnitType)
+            Dim CONSTRAINTS_PASSED2 As Boolean
+            Dim CONSTRAINTS_PASSED3 As Boolean
+            Dim CONSTRAINTS_PASSED4 As Boolean
 
             Dim Local_STRUCTURAL_PANEL As MODELESTRUCTURAL.ContourPlate
             Dim COMPONENT As MODELESTRUCTURAL.Component
             Dim COMPONENT_INPUT As ComponentInput
 
 
-            While (OBJECTS_ENUMERATOR.MoveNext())
-                ' Throws InvalidCastException when the selected object is not a ContourPlate; with
-                ' no Try, the caller gets the exception after earlier slabs are committed.
+            While (CONSTRAINTS_PASSED AndAlso OBJECTS_ENUMERATOR.MoveNext())
+                ' Objects that are not cast-in-situ slabs are skipped before the cast.
+                CONSTRAINTS_PASSED2 = Object.Equals(FULLNAME_CLASS, OBJECTS_ENUMERATOR.Current.GetType().FullName)
+                If Not CONSTRAINTS_PASSED2 Then Continue While
+                CONSTRAINTS_PASSED3 = Object.Equals(BEAM_TYPE_ENUM, DirectCast(OBJECTS_ENUMERATOR.Current, MODELESTRUCTURAL.ContourPlate).Type)
+                CONSTRAINTS_PASSED4 = Object.Equals(CASTUNIT_TYPE, DirectCast(DirectCast(OBJECTS_ENUMERATOR.Current, MODELESTRUCTURAL.ContourPlate), MODELESTRUCTURAL.Part).CastUnitType)
+                If Not (CONSTRAINTS_PASSED3 AndAlso CONSTRAINTS_PASSED4) Then Continue While
                 Local_STRUCTURAL_PANEL = OBJECTS_ENUMERATOR.Current
 
 
