@@ -49,7 +49,7 @@ Public NotInheritable Class CLASS_TESTERS_ETABS
         Dim label = New System.Windows.Forms.Label
         If result = 0 Then
             Dim EXPORTER = New BIMLINKvY.BIMLINK.Export.CWrite_CSiEtabs(csimodel, label)
-            result = csimodel.SetPresentUnits(CSIeTABS.eUnits.kgf_mm_C)
+            result = csimodel.SetPresentUnits(CSIeTABS.eUnits.kgf_m_C)
             result = csimodel.File.NewGridOnly(30, 3.6, 4.5, 10, 6, 6#, 7#)
             '(nstory As Integer, 
             'height   As Double, 
