@@ -27,9 +27,10 @@ Public NotInheritable Class CLASS_TESTERS_TEKLA_REBAR_N
                 If Object.Equals(RebarShellType, DirectCast(MyEnumerator.Current, Tekla.Structures.Model.ContourPlate).Type) Then
                     Dim SEL_SHELL = DirectCast(MyEnumerator.Current, Tekla.Structures.Model.ContourPlate)
                     Dim The_Material_With_The_Thickness = SEL_SHELL.Finish
-                    ' The slab's Finish is the dictionary key. A finish with no entry throws
-                    ' KeyNotFoundException and ends the loop, leaving earlier slabs committed.
-                    Dim Entry_REINFORCEMENT_COMPONENT_Data As cTeklaComponent18 = book(The_Material_With_The_Thickness)
+                    ' The slab's Finish is the dictionary key. A finish with no entry is skipped
+                    ' and the loop goes on to the next selected object.
+                    Dim Entry_REINFORCEMENT_COMPONENT_Data As cTeklaComponent18 = Nothing
+                    If Not book.TryGetValue(The_Material_With_The_Thickness, Entry_REINFORCEMENT_COMPONENT_Data) Then Continue While
                     MY_NEW_MODIFIER_COMPONENT_REINFORCMENT.Number = 30000018
                     ' The standard attributes load first so that the entry's values overwrite
                     ' them.
