@@ -1004,6 +1004,8 @@ Public NotInheritable Class CLASS_TESTER_TEKLA_REINFORCEMENTS
                 '----------------------------------------------------------
                 myTeklaModel.CommitChanges()
                 '-----------------------------------------------------------------
+                myresult = 0
+                '-----------------------------------------------------------------
             End If
 
         Loop
