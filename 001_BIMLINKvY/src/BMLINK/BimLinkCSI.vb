@@ -64,11 +64,11 @@ Namespace BMLINK
             End If
 
 
-            If P1.X - P2.X + (P1.Y - P2.Y) = 0.0 Then
+            If Math.Abs(P1.X - P2.X) + Math.Abs(P1.Y - P2.Y) = 0.0 Then
                 FrameDesignOrient = eBIM_FrameDesignOrientation.Column
                 Return 0
 
-            ElseIf Math.Abs(P1.X - P2.X + (P1.Y - P2.Y)) < Angular_Tolerance Then
+            ElseIf Math.Abs(P1.X - P2.X) + Math.Abs(P1.Y - P2.Y) < Angular_Tolerance Then
                 FrameDesignOrient = eBIM_FrameDesignOrientation.Column
                 Return 0
             End If
