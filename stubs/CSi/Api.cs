@@ -137,8 +137,12 @@ namespace CSiAPIv1
         int GetConcreteL(string Name, ref string FileName, ref string MatProp, ref double T3, ref double T2, ref double Tf, ref double TwC, ref double TwT, ref bool MirrorAbout2, ref bool MirrorAbout3, ref int Color, ref string Notes, ref string GUID);
         int SetConcreteTee(string Name, string MatProp, double T3, double T2, double Tf, double TwF, double TwT, bool MirrorAbout3, int Color = -1, string Notes = "", string GUID = "");
         int GetConcreteTee(string Name, ref string FileName, ref string MatProp, ref double T3, ref double T2, ref double Tf, ref double TwF, ref double TwT, ref bool MirrorAbout3, ref int Color, ref string Notes, ref string GUID);
+#endif
+#if !SAP2000
         int GetPlate(string Name, ref string FileName, ref string MatProp, ref double T3, ref double T2, ref int Color, ref string Notes, ref string GUID);
+#endif
         int GetRod(string Name, ref string FileName, ref string MatProp, ref double T3, ref int Color, ref string Notes, ref string GUID);
+#if ETABS
         int GetAllFrameProperties(ref int NumberNames, ref string[] MyName, ref eFramePropType[] PropType, ref double[] T3, ref double[] T2, ref double[] Tf, ref double[] Tw, ref double[] T2b, ref double[] Tfb);
 #elif !CSIAPI
         int SetColdC(string Name, string MatProp, double T3, double T2, double Thickness, double Radius, double LipDepth, int Color = -1, string Notes = "", string GUID = "");

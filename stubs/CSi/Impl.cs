@@ -477,6 +477,8 @@ namespace CSiAPIv1.StandIn
             FileName = s.FileName; T3 = s.V("T3"); T2 = s.V("T2"); Tf = s.V("Tf"); TwF = s.V("TwF"); TwT = s.V("TwT"); MirrorAbout3 = s.B("MirrorAbout3");
             return Out(s, ref MatProp, ref Color, ref Notes, ref GUID);
         }
+#endif
+#if !SAP2000
         public int GetPlate(string Name, ref string FileName, ref string MatProp, ref double T3, ref double T2, ref int Color, ref string Notes, ref string GUID)
         {
             var s = Sec(Name, eFramePropType.SteelPlate);
@@ -484,6 +486,7 @@ namespace CSiAPIv1.StandIn
             FileName = s.FileName; T3 = s.V("T3"); T2 = s.V("T2");
             return Out(s, ref MatProp, ref Color, ref Notes, ref GUID);
         }
+#endif
         public int GetRod(string Name, ref string FileName, ref string MatProp, ref double T3, ref int Color, ref string Notes, ref string GUID)
         {
             var s = Sec(Name, eFramePropType.SteelRod);
@@ -491,6 +494,7 @@ namespace CSiAPIv1.StandIn
             FileName = s.FileName; T3 = s.V("T3");
             return Out(s, ref MatProp, ref Color, ref Notes, ref GUID);
         }
+#if ETABS
         public int GetAllFrameProperties(ref int NumberNames, ref string[] MyName, ref eFramePropType[] PropType, ref double[] T3, ref double[] T2, ref double[] Tf, ref double[] Tw, ref double[] T2b, ref double[] Tfb)
         {
             var all = M.FrameSections.ToList();

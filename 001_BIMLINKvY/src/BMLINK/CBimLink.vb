@@ -538,6 +538,12 @@ Public MustInherit Class CBimLink
                         myprofil.Set_PropFrameBEAM(CSiWriter, "A615Gr60", "A615Gr60", 40)
                         myprofil.Set_PropFrameCOL(CSiWriter, "A615Gr60", "A615Gr60", 25, "16d", "16d")
                     Case Tekla.Structures.Catalogs.ProfileItem.ProfileItemTypeEnum.PROFILE_T
+                        Dim myprofil As New CPropFrame_SteelTEE_T With {
+                            .ProfileName = ProfileName_,
+                            .ProfileMat = Matprop_
+                        }
+                        myprofil.TranslateParameters(myitem.profil_parameter_List)
+                        myprofil.Set_PropFrame(CSiWriter)
                     Case Tekla.Structures.Catalogs.ProfileItem.ProfileItemTypeEnum.PROFILE_U
                         Dim myprofil As New CPropFrame_SteelChannel_C With {
                             .ProfileName = ProfileName_,
@@ -799,8 +805,12 @@ Public MustInherit Class CBimLink
                     myprofil.Get_PropFrame(mycsimodel)
                     DynamicName = myprofil.GetDynamicName()
                 Case CSiBridge1.eFramePropType.SteelPlate
+                    Dim fileName As String = ""
+                    retPROP = mycsimodel.PropFrame.GetPlate(infoName.Name, fileName, infoName.Matprop, infoName.T3, infoName.T2, infoName.Color, infoName.Notes, infoName.GUID)
                     mycallresult_int = Get_SteelPlate(DynamicName, infoName.T3, infoName.T2)
                 Case CSiBridge1.eFramePropType.SteelRod
+                    Dim fileName As String = ""
+                    retPROP = mycsimodel.PropFrame.GetRod(infoName.Name, fileName, infoName.Matprop, infoName.T3, infoName.Color, infoName.Notes, infoName.GUID)
                     mycallresult_int = Get_SteelRod(DynamicName, infoName.T3)
                 Case CSiBridge1.eFramePropType.Variable
                     Dim infoName2 As New Info_PropFrame With {.Name = infoName.Name}
@@ -900,8 +910,12 @@ Public MustInherit Class CBimLink
                     myprofil.Get_PropFrame(mycsimodel)
                     DynamicName = myprofil.GetDynamicName()
                 Case CSiAPIv1.eFramePropType.SteelPlate
+                    Dim fileName As String = ""
+                    retPROP = mycsimodel.PropFrame.GetPlate(infoName.Name, fileName, infoName.Matprop, infoName.T3, infoName.T2, infoName.Color, infoName.Notes, infoName.GUID)
                     mycallresult_int = Get_SteelPlate(DynamicName, infoName.T3, infoName.T2)
                 Case CSiAPIv1.eFramePropType.SteelRod
+                    Dim fileName As String = ""
+                    retPROP = mycsimodel.PropFrame.GetRod(infoName.Name, fileName, infoName.Matprop, infoName.T3, infoName.Color, infoName.Notes, infoName.GUID)
                     mycallresult_int = Get_SteelRod(DynamicName, infoName.T3)
                 Case CSiAPIv1.eFramePropType.DblAngle
                 Case CSiAPIv1.eFramePropType.PCCGirderU
