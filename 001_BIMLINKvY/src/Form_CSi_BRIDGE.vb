@@ -167,6 +167,7 @@ Public Class Form_CSi_BRIDGE
 
     End Sub
     Private Sub BT_EXPORT_MAIN_Click(sender As Object, e As EventArgs) Handles BT_EXPORT_MAIN.Click
+        If Me.BW02.IsBusy Then Exit Sub
         Me.BW02.RunWorkerAsync()
     End Sub
 
@@ -196,6 +197,7 @@ Public Class Form_CSi_BRIDGE
             BTK_TEST_Pass_Info_Properties()
             BTK_TEST_Pass_Info_ModelObjects()
 
+            If ChBx_Grids.CheckState = CheckState.Checked Then BTK_TEST_GRIDS_Click()
             BTK_TEST_FRAMES_Click()
             BTK_TEST_FLOORS_Click()
             Label1.Text = "Finishing...."
