@@ -54,16 +54,7 @@ Public Class Form_CSi_ETABS
 
     Public Property OAP As ETABSv1.cOAPI
 
-    Public ReadOnly Property SOLofControls As New SortedDictionary(Of EControls, SControls) From {
-        {EControls.Grids, New SControls With {.cPB = Me.PRB_GRIDS, .cLb = Me.LBL_GRIDS}},
-        {EControls.Materials, New SControls With {.cPB = Me.PRB_MATS, .cLb = Me.LBL_MATERIALS}},
-        {EControls.Beams, New SControls With {.cPB = Me.PRB_BEAMS, .cLb = Me.LBL_BEAMS}},
-        {EControls.Columns, New SControls With {.cPB = Me.PRB_COLS, .cLb = Me.LBL_COLS}},
-        {EControls.Braces, New SControls With {.cPB = Me.PRB_BRACES, .cLb = Me.LBL_BRACES}},
-        {EControls.Walls, New SControls With {.cPB = Me.PRB_WALLS, .cLb = Me.LBL_WALLS}},
-        {EControls.Floors, New SControls With {.cPB = Me.PRB_SLABS, .cLb = Me.LBL_FLOORS}},
-        {EControls.Openings, New SControls With {.cPB = Me.PRB_OPENINGS, .cLb = Me.LBL_OPENINGS}}
-        }
+    Public ReadOnly Property SOLofControls As SortedDictionary(Of EControls, SControls)
 
     Dim mmm_reader As OAPIStatic
 
@@ -76,6 +67,16 @@ Public Class Form_CSi_ETABS
     ''' <remarks></remarks>
     Public Sub New(ByVal linkEtabs As ETABSv1.cSapModel, ByVal linkedTEKLA As Model, ByVal OAPI As ETABSv1.cOAPI)
         InitializeComponent()
+        _SOLofControls = New SortedDictionary(Of EControls, SControls) From {
+        {EControls.Grids, New SControls With {.cPB = Me.PRB_GRIDS, .cLb = Me.LBL_GRIDS}},
+        {EControls.Materials, New SControls With {.cPB = Me.PRB_MATS, .cLb = Me.LBL_MATERIALS}},
+        {EControls.Beams, New SControls With {.cPB = Me.PRB_BEAMS, .cLb = Me.LBL_BEAMS}},
+        {EControls.Columns, New SControls With {.cPB = Me.PRB_COLS, .cLb = Me.LBL_COLS}},
+        {EControls.Braces, New SControls With {.cPB = Me.PRB_BRACES, .cLb = Me.LBL_BRACES}},
+        {EControls.Walls, New SControls With {.cPB = Me.PRB_WALLS, .cLb = Me.LBL_WALLS}},
+        {EControls.Floors, New SControls With {.cPB = Me.PRB_SLABS, .cLb = Me.LBL_FLOORS}},
+        {EControls.Openings, New SControls With {.cPB = Me.PRB_OPENINGS, .cLb = Me.LBL_OPENINGS}}
+        }
         ' The models must be stored before the readers and writers are built, because those
         ' constructors read them through Mycsimodel and Mytklmodel. All four share Label1 for
         ' status text.
