@@ -14,6 +14,15 @@ Public Class Form_CSi_SAP2000
         ' This call is required by the designer.
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
+        _SOLofControls = New SortedDictionary(Of EControls, SControls) From {
+            {EControls.Grids, New SControls With {.cPB = PRB_GRIDS, .cLb = LBL_GRIDS}},
+            {EControls.Materials, New SControls With {.cPB = PRB_MATS, .cLb = LBL_MATERIALS}},
+            {EControls.Beams, New SControls With {.cPB = PRB_BEAMS, .cLb = LBL_BEAMS}},
+            {EControls.Columns, New SControls With {.cPB = PRB_COLS, .cLb = LBL_COLS}},
+            {EControls.Braces, New SControls With {.cPB = PRB_BRACES, .cLb = LBL_BRACES}},
+            {EControls.Walls, New SControls With {.cPB = PRB_WALLS, .cLb = LBL_WALLS}},
+            {EControls.Floors, New SControls With {.cPB = PRB_SLABS, .cLb = LBL_FLOORS}},
+            {EControls.Openings, New SControls With {.cPB = PRB_OPENINGS, .cLb = LBL_OPENINGS}}}
         _Mycsimodel = linkmodel
         _Mytklmodel = myteklamodel
         _OAP = coapi
@@ -33,15 +42,7 @@ Public Class Form_CSi_SAP2000
     Public ReadOnly Property OAP As cOAPI
     Public ReadOnly Property Mycsimodel As cSapModel
     Public ReadOnly Property Mytklmodel As Tekla.Structures.Model.Model
-    Public ReadOnly Property SOLofControls As New SortedDictionary(Of EControls, SControls) From {
-        {EControls.Grids, New SControls With {.cPB = PRB_GRIDS, .cLb = LBL_GRIDS}},
-        {EControls.Materials, New SControls With {.cPB = PRB_MATS, .cLb = LBL_MATERIALS}},
-        {EControls.Beams, New SControls With {.cPB = PRB_BEAMS, .cLb = LBL_BEAMS}},
-        {EControls.Columns, New SControls With {.cPB = PRB_COLS, .cLb = LBL_COLS}},
-        {EControls.Braces, New SControls With {.cPB = PRB_BRACES, .cLb = LBL_BRACES}},
-        {EControls.Walls, New SControls With {.cPB = PRB_WALLS, .cLb = LBL_WALLS}},
-        {EControls.Floors, New SControls With {.cPB = PRB_SLABS, .cLb = LBL_FLOORS}},
-        {EControls.Openings, New SControls With {.cPB = PRB_OPENINGS, .cLb = LBL_OPENINGS}}}
+    Public ReadOnly Property SOLofControls As SortedDictionary(Of EControls, SControls)
 #End Region
 
     Private Sub frm_CSI_SAP2000_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -461,25 +462,15 @@ Public Class Form_CSi_SAP2000
         End Try
     End Sub
     ''' <summary>
-    ''' Reads properties from the whole Tekla model, not from the export set. If beams, polybeams or
-    ''' contour plates are absent, it returns before creating materials and profiles and before its
+    ''' Reads properties from the whole Tekla model, not from the export set. If beams, polybeams and
+    ''' contour plates are all absent, it returns before creating materials and profiles and before its
     ''' three progress reports.
     ''' </summary>
     Private Sub BETA_TEST_ReadInfoProperties()
         Dim MyBeamsEnum = TeklaReader.GetAllObjsWType(ModelObject.ModelObjectEnum.BEAM)
         Dim MyPolyBeansEnum = TeklaReader.GetAllObjsWType(ModelObject.ModelObjectEnum.POLYBEAM)
         Dim MyPolyAreaEnum = TeklaReader.GetAllObjsWType(ModelObject.ModelObjectEnum.CONTOURPLATE)
-        If MyBeamsEnum.GetSize > 0 Then
-        Else
-            Exit Sub
-        End If
-
-        If MyPolyBeansEnum.GetSize > 0 Then
-        Else
-            Exit Sub
-        End If
-
-        If MyPolyAreaEnum.GetSize > 0 Then
+        If MyBeamsEnum.GetSize > 0 OrElse MyPolyBeansEnum.GetSize > 0 OrElse MyPolyAreaEnum.GetSize > 0 Then
         Else
             Exit Sub
         End If
