@@ -148,6 +148,7 @@ Public Class frm_BIMLINKExchangePARENT
         Catch ex As Exception
 
             MessageBox.Show(ex.ToString)
+            Me.Show()
         End Try
     End Sub
 
@@ -173,6 +174,7 @@ Public Class frm_BIMLINKExchangePARENT
         Catch ex As Exception
 
             MessageBox.Show(ex.ToString)
+            Me.Show()
         End Try
     End Sub
     Private Sub BT_IMP_EXP_gen_Click(sender As Object, e As EventArgs)
@@ -197,6 +199,7 @@ Public Class frm_BIMLINKExchangePARENT
         Catch ex As Exception
 
             MessageBox.Show(ex.ToString)
+            Me.Show()
         End Try
     End Sub
     Private Sub BT_TEKLA_2_ETABS_Click(sender As Object, e As EventArgs) Handles BT_TEKLA_2_ETABS.Click
@@ -219,6 +222,8 @@ Public Class frm_BIMLINKExchangePARENT
 
 
         Catch ex As Exception
+            MessageBox.Show(ex.ToString)
+            Me.Show()
         End Try
     End Sub
 
@@ -243,6 +248,7 @@ Public Class frm_BIMLINKExchangePARENT
         Catch ex As Exception
 
             MessageBox.Show(ex.ToString)
+            Me.Show()
 
         End Try
     End Sub
@@ -268,6 +274,7 @@ Public Class frm_BIMLINKExchangePARENT
         Catch ex As Exception
 
             MessageBox.Show(ex.ToString)
+            Me.Show()
 
         End Try
     End Sub
