@@ -72,6 +72,7 @@ Public Class frm_BIMLINK_LINKS
         Dim ObjType_Array() As Integer = {}
         Dim ObjName_Array() As String = {}
         [ErrOR] = myCBridgeModel.SelectObj.GetSelected(ObjCount, ObjType_Array, ObjName_Array)
+        If ObjName_Array Is Nothing OrElse ObjName_Array.Length = 0 Then Exit Sub
         Dim _x As Double = -10
         Dim _y As Double = -10
         Dim _z As Double = -10
