@@ -105,8 +105,6 @@ Namespace Trigonometry
             Dim r_Atan As New List(Of Double)
             Dim R_Atan_ As Double = 0.0
             For Each v_Object As Double In d
-                Debug.Assert(v_Object <= 1)
-                Debug.Assert(v_Object >= -1)
                 R_Atan_ = Math.Atan(v_Object)
                 r_Atan.Add(R_Atan_)
             Next
