@@ -200,6 +200,7 @@ Public Class Form_CSi_ETABS
     End Sub
 
     Private Sub BT_EXPORT_MAIN_Click(sender As System.Object, e As System.EventArgs) Handles BT_EXPORT_MAIN.Click
+        If Me.BW02.IsBusy Then Exit Sub
         Me.BW02.RunWorkerAsync()
     End Sub
 

@@ -125,6 +125,7 @@ Public Class Form_CSi_SAP2000
     End Sub
 
     Private Sub BT_EXPORT_MAIN_Click(sender As Object, e As EventArgs) Handles BT_EXPORT_MAIN.Click
+        If BW02.IsBusy Then Exit Sub
         BW02.RunWorkerAsync()
     End Sub
 
