@@ -17,9 +17,11 @@ Public Class Form_CSi_BRIDGE
     Public ReadOnly Property Mytklmodel As Tekla.Structures.Model.Model
     ''' <summary>
     ''' Being a SortedDictionary, enumeration follows the EControls key order, not the order written
-    ''' here.
+    ''' here. It is built when read, so it holds the controls that InitializeComponent made.
     ''' </summary>
-    Public ReadOnly Property SOLofControls As Generic.SortedDictionary(Of EControls, SControls) = New SortedDictionary(Of EControls, SControls) From {
+    Public ReadOnly Property SOLofControls As Generic.SortedDictionary(Of EControls, SControls)
+        Get
+            Return New SortedDictionary(Of EControls, SControls) From {
             {EControls.Grids, New SControls() With {.cPB = PRB_GRIDS, .cLb = LBL_GRIDS}},
             {EControls.Materials, New SControls() With {.cPB = PRB_MATS, .cLb = LBL_MATERIALS}},
             {EControls.Beams, New SControls() With {.cPB = PRB_BEAMS, .cLb = LBL_BEAMS}},
@@ -29,6 +31,8 @@ Public Class Form_CSi_BRIDGE
             {EControls.Floors, New SControls() With {.cPB = PRB_SLABS, .cLb = LBL_FLOORS}},
             {EControls.Openings, New SControls() With {.cPB = PRB_OPENINGS, .cLb = LBL_OPENINGS}}
         }
+        End Get
+    End Property
     ''' <summary>
     ''' The readers and writers are built after InitializeComponent, because each is handed Label1
     ''' for its status text.
