@@ -443,8 +443,10 @@ Namespace BIMLINK.Import
                     Select Case callresultlocal
 
                         Case 0
-                            Me.ReadProfile_STEEL_HOTROLLED_FASTER(InfoX)
-                            ProfileString_Dyn = InfoX.ProfileString_DYNAMIC
+                            Dim StartInfo As New Info_PropFrame With {.Name = InfoX.Auto_StartSection}
+                            Mycsimodel.PropFrame.GetTypeOAPI(StartInfo.Name, StartInfo.FramePropType_CBRID)
+                            Me.ReadProfile_STEEL_HOTROLLED_FASTER(StartInfo)
+                            ProfileString_Dyn = StartInfo.ProfileString_DYNAMIC
 
                         Case Else
 
@@ -560,6 +562,7 @@ infoName.TW + infoName.DistBack2Back) & "-" & infoName.TF & "-" & infoName.T2
                     ProfileString_Dyn = Get_SteelPlate("", infoName)
 
                 Case 40 'Rods
+                    Mycsimodel.PropFrame.GetRod(infoName.Name, infoName.FileName, infoName.Matprop, infoName.T3, infoName.Color, infoName.Notes, infoName.GUID)
                     Me.mycallresult_int = Get_SteelRod(ProfileString_Dyn, infoName.T3)
 
                 Case Else '[SteelI]

@@ -694,7 +694,9 @@ Namespace BIMLINK.Import
                     Flag_CallResult = sinfo_CHS.Get_PropFrame(Mycsimodel)
                     DynamicName = sinfo_CHS.GetDynamicName
                 Case SAP2000v1.eFramePropType.SteelPlate : mycallresult_int = Get_SteelPlate(SINFO) : DynamicName = Get_SteelPlate("", SINFO)
-                Case SAP2000v1.eFramePropType.SteelRod : mycallresult_int = Get_SteelRod(DynamicName, SINFO.T3)
+                Case SAP2000v1.eFramePropType.SteelRod
+                    Mycsimodel.PropFrame.GetRod(SINFO.Name, SINFO.FileName, SINFO.Matprop, SINFO.T3, SINFO.Color, SINFO.Notes, SINFO.GUID)
+                    mycallresult_int = Get_SteelRod(DynamicName, SINFO.T3)
                 Case Else : DynamicName = "PL20*3"
             End Select
         End Sub
@@ -947,7 +949,9 @@ Namespace BIMLINK.Import
                     InfoX.Color = sinfo_CHS.Color
                     ProfileString_Dyn = sinfo_CHS.GetDynamicName
                 Case SAP2000v1.eFramePropType.SteelPlate : mycallresult_int = Get_SteelPlate(InfoX) : ProfileString_Dyn = Get_SteelPlate("", InfoX)
-                Case SAP2000v1.eFramePropType.SteelRod : mycallresult_int = Get_SteelRod(ProfileString_Dyn, InfoX.T3)
+                Case SAP2000v1.eFramePropType.SteelRod
+                    Mycsimodel.PropFrame.GetRod(InfoX.Name, InfoX.FileName, InfoX.Matprop, InfoX.T3, InfoX.Color, InfoX.Notes, InfoX.GUID)
+                    mycallresult_int = Get_SteelRod(ProfileString_Dyn, InfoX.T3)
                 Case Else : ProfileString_Dyn = "PL20*3"
             End Select
             InfoX.ProfileString_DYNAMIC = ProfileString_Dyn
