@@ -5,7 +5,8 @@
 Public Class StartedWindowTests
     <Fact>
     Public Sub Sap2000ToEtabsCopiesMaterialsSectionsAndFrames()
-        Models.Copy("SAP2000_MODEL", "sap2000_frame.json")
+        ' A material of no design type stays of that type.
+        Models.Edit(Models.Copy("SAP2000_MODEL", "sap2000_frame.json"), "Materials", New With {.C30 = New With {.Type = 2}, .A992 = New With {.Type = 1}, .NONE = New With {.Type = 3}})
         Models.Write("ETABS_MODEL", New With {.Units = 7})
         Dim window As New FormBIMLINKCSI()
         window.Show()
@@ -19,7 +20,10 @@ Public Class StartedWindowTests
         window.Close()
         Dim n = 0, names As String() = Nothing
         etabs.PropMaterial.GetNameList(n, names)
-        Assert.Equal({"C30", "A992"}, names)
+        Assert.Equal({"C30", "A992", "NONE"}, names)
+        Dim kind As ETABSv1.eMatType, materialColor = 0, materialNotes = "", materialGuid = ""
+        etabs.PropMaterial.GetMaterial("NONE", kind, materialColor, materialNotes, materialGuid)
+        Assert.Equal(ETABSv1.eMatType.NoDesign, kind)
         etabs.PropFrame.GetNameList(n, names)
         Assert.Contains("COL400", names)
         Assert.Contains("CIRC500", names)

@@ -47,7 +47,8 @@ Public Class TeklaToEtabsTests
     <Fact>
     Public Sub ExportsTheWholeModelToEtabs()
         Models.Write("ETABS_MODEL", New With {.Units = 7})
-        Models.Copy("TEKLA_MODEL", "tekla_frame.json")
+        ' With nothing selected in Tekla, the areas still come from the whole model.
+        Models.Edit(Models.Copy("TEKLA_MODEL", "tekla_frame.json"), "Selected", New String() {})
         Dim etabs As ETABSv1.cSapModel = Nothing
         Dim window As Form_CSi_ETABS = OpenTeklaToEtabs(etabs)
         Assert.Equal({"Columns(2)", "Beams(2)", "PolyBeams(1)", "Floors(2)", "Grids (1)"},

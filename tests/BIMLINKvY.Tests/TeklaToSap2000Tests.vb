@@ -99,6 +99,8 @@ Public Class TeklaToSap2000Tests
     Public Sub TeklaSelectionOnlyExportsTheSelectedParts()
         Dim teklaFile As String = Models.Copy("TEKLA_MODEL", "tekla_frame.json")
         Models.Edit(teklaFile, "Selected", {"00000000-0000-0000-0000-000000000001", "00000000-0000-0000-0000-000000000006"})
+        ' A model with no polybeams still gets its materials and sections.
+        Models.Edit(teklaFile, "PolyBeams", New String() {})
         Models.Write("SAP2000_MODEL", New With {.Units = 7})
         Dim sap As SAP2000v1.cSapModel = Nothing
         Dim window As Form_CSi_SAP2000 = OpenTeklaToSap2000(sap)
@@ -106,5 +108,6 @@ Public Class TeklaToSap2000Tests
         EtabsToTeklaTests.Export(window.BT_EXPORT_ALL)
         Assert.Equal({"frame 1 400*400 (0,0,0)-(0,0,3000) angle 0 cardinal 5", "area 1 TS_200_mm 4"},
                      Describe(sap).Split({vbCrLf, vbLf}, StringSplitOptions.None).Where(Function(l) l.StartsWith("frame") OrElse l.StartsWith("area")))
+        Assert.Contains("materials C30 S355", Describe(sap))
     End Sub
 End Class
