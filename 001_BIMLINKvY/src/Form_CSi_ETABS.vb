@@ -56,7 +56,7 @@ Public Class Form_CSi_ETABS
 
     Public ReadOnly Property SOLofControls As SortedDictionary(Of EControls, SControls)
 
-    Dim mmm_reader As OAPIStatic
+    Dim csiModelReader As OAPIStatic
 
     ''' <summary>
     ''' Constructor
@@ -87,7 +87,7 @@ Public Class Form_CSi_ETABS
         Me._CSiReader = New CRead_CSiEtabs(Mycsimodel, Me.Label1)
         Me._TeklaReader = New CRead_Tekla2019(Mytklmodel, Me.Label1)
         Me._TeklaWriter = New CWrite_TeklaV19(Mytklmodel, Me.Label1)
-        Me.mmm_reader = New TalvoVo.OAPIStatic(OAPI)
+        Me.csiModelReader = New TalvoVo.OAPIStatic(OAPI)
 
     End Sub
 
@@ -102,12 +102,12 @@ Public Class Form_CSi_ETABS
 
         ' These labels are filled on the UI thread from the OAPIStatic counts before the count
         ' worker starts.
-        Me.UC_BimLink1.ItemName = String.Format("Materials ({0})", Me.mmm_reader.CSiModel.DicCounter(TalvoVo.ModelSpace.ObjectClassModelSpace.ElementsType.PropMaterial))
-        Me.UC_BimLink2.ItemName = String.Format("Prop Frames ({0})", Me.mmm_reader.CSiModel.mm_prop_Frames)
-        Me.UC_BimLink3.ItemName = String.Format("Prop Areas ({0})", Me.mmm_reader.CSiModel.mm_prop_Areas)
-        Me.UC_BimLink4.ItemName = String.Format("Obj Frames ({0})", Me.mmm_reader.CSiModel.m_Obj_Frames)
-        Me.UC_BimLink5.ItemName = String.Format("Obj Areas ({0})", Me.mmm_reader.CSiModel.m_Obj_Areas)
-        Me.UC_BimLink6.ItemName = String.Format("Obj Points ({0})", Me.mmm_reader.CSiModel.DicCounter(TalvoVo.ModelSpace.ObjectClassModelSpace.ElementsType.PointObj))
+        Me.UC_BimLink1.ItemName = String.Format("Materials ({0})", Me.csiModelReader.CSiModel.DicCounter(TalvoVo.ModelSpace.ObjectClassModelSpace.ElementsType.PropMaterial))
+        Me.UC_BimLink2.ItemName = String.Format("Prop Frames ({0})", Me.csiModelReader.CSiModel.mm_prop_Frames)
+        Me.UC_BimLink3.ItemName = String.Format("Prop Areas ({0})", Me.csiModelReader.CSiModel.mm_prop_Areas)
+        Me.UC_BimLink4.ItemName = String.Format("Obj Frames ({0})", Me.csiModelReader.CSiModel.m_Obj_Frames)
+        Me.UC_BimLink5.ItemName = String.Format("Obj Areas ({0})", Me.csiModelReader.CSiModel.m_Obj_Areas)
+        Me.UC_BimLink6.ItemName = String.Format("Obj Points ({0})", Me.csiModelReader.CSiModel.DicCounter(TalvoVo.ModelSpace.ObjectClassModelSpace.ElementsType.PointObj))
 
         Me.BW01.RunWorkerAsync()
 
@@ -290,16 +290,16 @@ Public Class Form_CSi_ETABS
         'Read Rebar Materials
         'Read Prop Frames
         'Read Prop Areas
-        Me.mmm_reader.CSiModel.UpDate_Reading_Properties()
+        Me.csiModelReader.CSiModel.UpDate_Reading_Properties()
 
-        Dim listMATERIALS = Me.mmm_reader.CSiModel.DBase_Materials.ExportOnlyMaterials()
+        Dim listMATERIALS = Me.csiModelReader.CSiModel.DBase_Materials.ExportOnlyMaterials()
 
         'Create Materials  ####
         If listMATERIALS.Count > 0 Then
             ' This message box runs on the worker thread and holds the export until it is
             ' dismissed.
             MessageBox.Show("Good work")
-            Me.mmm_reader.CSiModel.UpDate_Reading_ModelObjects()
+            Me.csiModelReader.CSiModel.UpDate_Reading_ModelObjects()
             MessageBox.Show("Model Objects: OK")
             Me.TeklaWriter.CreateMaterials(listMATERIALS)
             Me.BW02.ReportProgress(Me.ProgressBar1.Value + 1)

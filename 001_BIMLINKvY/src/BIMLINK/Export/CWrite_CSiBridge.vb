@@ -35,8 +35,8 @@ Partial Public NotInheritable Class CWrite_CSiBridge
             Dim ret As Integer
             ' Grid ordinates and origins read from the detailing model are passed in millimetres.
             ret = Getmodel.SetPresentUnits(eUnits.kgf_mm_C)
-            Dim listoflogswrongprofiles As List(Of sInfo_GridRectangular) = TeklaReader.Get_LOFInfo_RectangularGrid
-            For Each infogrid In listoflogswrongprofiles
+            Dim SystemGridlist As List(Of sInfo_GridRectangular) = TeklaReader.Get_LOFInfo_RectangularGrid
+            For Each infogrid In SystemGridlist
                 Dim Countsist = Getmodel.CoordSys.Count
                 ' The coordinate system count is read on every pass, so a name holding a {0}
                 ' placeholder is numbered after the systems already present. Example: "Grid {0}"

@@ -60,15 +60,15 @@ Namespace BIMLINK.Tester
                 myTeklaModel.GetWorkPlaneHandler.SetCurrentTransformationPlane(MyTransformPlane)
 
                 Dim myTeklaSolid As Solid = DirectCast(Local_STRUCTURAL_panel, Part).GetSolid()
-                Dim siriuspts As New BIMLINKvY.BIMLINK.TEKLACOMPONENTS.sTeklaPoints
-                siriuspts = siriuspts.get_5_StartPoints_for_beam_stirrup(myTeklaSolid)
+                Dim stirrupPoints As New BIMLINKvY.BIMLINK.TEKLACOMPONENTS.sTeklaPoints
+                stirrupPoints = stirrupPoints.get_5_StartPoints_for_beam_stirrup(myTeklaSolid)
 
                 COMPONENT_INPUT = New ComponentInput()
                 COMPONENT_INPUT.AddInputObject(Local_STRUCTURAL_panel)
                 ' The component takes its inputs in the order added: part, polygon, then the two
                 ' positions.
-                COMPONENT_INPUT.AddInputPolygon(siriuspts.PoligonStirrupPoints)
-                COMPONENT_INPUT.AddTwoInputPositions(siriuspts.StartPoint, siriuspts.EndPoint)
+                COMPONENT_INPUT.AddInputPolygon(stirrupPoints.PoligonStirrupPoints)
+                COMPONENT_INPUT.AddTwoInputPositions(stirrupPoints.StartPoint, stirrupPoints.EndPoint)
 
                 COMPONENT.SetComponentInput(COMPONENT_INPUT)
                 COMPONENT.Insert()
