@@ -195,7 +195,7 @@ Partial Public NotInheritable Class CWrite_CSiBridge
             ' puts its value in TAngle and leaves XRYZCoord empty; every other type does the
             ' reverse. Only the first row fills AllVisible and BubbleSize. Example: name "G1",
             ' type X, id "A", value 0 gives "G1,X,A,0,,Primary,Gray8Dark,Yes,End,Yes, 1.25".
-            TableString += name & "," & GridTypes(I) & "," & Ids(I) & "," & If(GridTypes(I) = "T", "," & values(I).ToString(System.Globalization.CultureInfo.InvariantCulture), values(I).ToString(System.Globalization.CultureInfo.InvariantCulture) & ",") & ",Primary,Gray8Dark," & Visibles(I) & "," & BubbleLocs(I) & If(I = 0, ",Yes, 1.25", ",,") & vbNewLine
+            TableString += name & "," & GridTypes(I) & "," & Ids(I) & "," & If(GridTypes(I) = "T", "," & values(I).ToString(Globalization.CultureInfo.InvariantCulture), values(I).ToString(Globalization.CultureInfo.InvariantCulture) & ",") & ",Primary,Gray8Dark," & Visibles(I) & "," & BubbleLocs(I) & If(I = 0, ",Yes, 1.25", ",,") & vbNewLine
         Next
         Return TableString
     End Function

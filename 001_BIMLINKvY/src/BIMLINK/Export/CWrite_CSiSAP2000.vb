@@ -506,7 +506,7 @@ Namespace BIMLINK.Export
                     name & "," &
                     GridTypes(i) & "," &
                     Ids(i) & "," &
-                    If(GridTypes(i) = "T", "," & values(i).ToString(Global.System.Globalization.CultureInfo.InvariantCulture), values(i).ToString(Global.System.Globalization.CultureInfo.InvariantCulture) & ",") & "," &
+                    If(GridTypes(i) = "T", "," & values(i).ToString(Globalization.CultureInfo.InvariantCulture), values(i).ToString(Globalization.CultureInfo.InvariantCulture) & ",") & "," &
                     "Primary" & "," &
                     "Gray8Dark" & "," &
                     Visibles(i) & "," &
