@@ -1819,9 +1819,8 @@ Namespace BIMLINK.Export
 
                 Dim infoFrame As InfoSTRU.Info_FrameObject = Me.MySORD_FrameObj.Item(objname)
                 ' The InfoDB_PropFrames overload of CreateProfiles4Frames stores Nothing for every
-                ' section. Reading NonPris_NumberItems below therefore needs the sections loaded
-                ' through the Info_PropFrame list overload. Otherwise the exception reaches the
-                ' caller's Try and no beam is inserted.
+                ' section, an empty Info_PropFrame with no segments, so such beams are drawn as a
+                ' single part.
                 Dim infoPropFrame As Info_PropFrame = Me.SORD_PROPfFRAMES.Item(infoFrame.PropFrame)
 
                 'define basic element
