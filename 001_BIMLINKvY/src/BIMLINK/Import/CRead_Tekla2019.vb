@@ -1157,8 +1157,7 @@ Partial Public Class CRead_Tekla2019
 
             Dim cpalarra As List(Of ContourPlate) = Get_Filtered_ContourPlates(ArrOFElements)
 
-            ' The areas come from the plates passed in, filtered by
-            ' selector.
+            ' The areas come from the plates passed in, filtered by selector.
             For Each cp As ContourPlate In cpalarra
                 If cp.Type = selector Then
                     Select Case selector
