@@ -16,7 +16,8 @@ Public Structure sTeklaPoints
     Public Property PoligonStirrupPoints As Polygon
     ''' <summary>
     ''' Every point here shares MinimumPoint.X, so the outline lies in the cross-section at the
-    ''' box's low-X end. Corners run max Y/min Z, max Y/max Z, min Y/max Z, then min Y/min Z.
+    ''' box's low-X end. Corners run max Y/min Z, max Y/max Z, min Y/max Z, min Y/min Z, and back
+    ''' to the first, which closes the stirrup.
     ''' </summary>
     Public Function get_5_StartPoints_for_beam_stirrup(
                          solidbeam As Solid
