@@ -805,12 +805,10 @@ Public MustInherit Class CBimLink
                     myprofil.Get_PropFrame(mycsimodel)
                     DynamicName = myprofil.GetDynamicName()
                 Case CSiBridge1.eFramePropType.SteelPlate
-                    Dim fileName As String = ""
-                    retPROP = mycsimodel.PropFrame.GetPlate(infoName.Name, fileName, infoName.Matprop, infoName.T3, infoName.T2, infoName.Color, infoName.Notes, infoName.GUID)
+                    retPROP = mycsimodel.PropFrame.GetPlate(infoName.Name, infoName.FileName, infoName.Matprop, infoName.T3, infoName.T2, infoName.Color, infoName.Notes, infoName.GUID)
                     mycallresult_int = Get_SteelPlate(DynamicName, infoName.T3, infoName.T2)
                 Case CSiBridge1.eFramePropType.SteelRod
-                    Dim fileName As String = ""
-                    retPROP = mycsimodel.PropFrame.GetRod(infoName.Name, fileName, infoName.Matprop, infoName.T3, infoName.Color, infoName.Notes, infoName.GUID)
+                    retPROP = mycsimodel.PropFrame.GetRod(infoName.Name, infoName.FileName, infoName.Matprop, infoName.T3, infoName.Color, infoName.Notes, infoName.GUID)
                     mycallresult_int = Get_SteelRod(DynamicName, infoName.T3)
                 Case CSiBridge1.eFramePropType.Variable
                     Dim infoName2 As New Info_PropFrame With {.Name = infoName.Name}
@@ -910,12 +908,10 @@ Public MustInherit Class CBimLink
                     myprofil.Get_PropFrame(mycsimodel)
                     DynamicName = myprofil.GetDynamicName()
                 Case CSiAPIv1.eFramePropType.SteelPlate
-                    Dim fileName As String = ""
-                    retPROP = mycsimodel.PropFrame.GetPlate(infoName.Name, fileName, infoName.Matprop, infoName.T3, infoName.T2, infoName.Color, infoName.Notes, infoName.GUID)
+                    retPROP = mycsimodel.PropFrame.GetPlate(infoName.Name, infoName.FileName, infoName.Matprop, infoName.T3, infoName.T2, infoName.Color, infoName.Notes, infoName.GUID)
                     mycallresult_int = Get_SteelPlate(DynamicName, infoName.T3, infoName.T2)
                 Case CSiAPIv1.eFramePropType.SteelRod
-                    Dim fileName As String = ""
-                    retPROP = mycsimodel.PropFrame.GetRod(infoName.Name, fileName, infoName.Matprop, infoName.T3, infoName.Color, infoName.Notes, infoName.GUID)
+                    retPROP = mycsimodel.PropFrame.GetRod(infoName.Name, infoName.FileName, infoName.Matprop, infoName.T3, infoName.Color, infoName.Notes, infoName.GUID)
                     mycallresult_int = Get_SteelRod(DynamicName, infoName.T3)
                 Case CSiAPIv1.eFramePropType.DblAngle
                 Case CSiAPIv1.eFramePropType.PCCGirderU
