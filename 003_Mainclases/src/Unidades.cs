@@ -135,9 +135,9 @@ namespace Main_clases
             switch (uForce)
             {
                 case UForce.N:
-                    return Pow(0.00010036113501928146, dim) * val;
+                    return Pow(9964.0164472819, dim) * val;
                 case UForce.KN:
-                    return Pow(0.10036113501928147, dim) * val;
+                    return Pow(9.9640164472819, dim) * val;
                 case UForce.T:
                     return val;
                 default:
@@ -216,9 +216,9 @@ namespace Main_clases
             switch (uForce)
             {
                 case UForce.N:
-                    return Pow(9964.0164472819, dim) * val;
+                    return Pow(0.00010036113501928146, dim) * val;
                 case UForce.KN:
-                    return Pow(9.9640164472819, dim) * val;
+                    return Pow(0.10036113501928147, dim) * val;
                 case UForce.T:
                     return val;
                 default:

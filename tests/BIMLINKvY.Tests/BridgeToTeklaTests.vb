@@ -38,11 +38,13 @@ Public Class BridgeToTeklaTests
     Public Sub SelectedObjectsOnlyExportsTheSelection()
         Dim bridgeFile As String = Models.Copy("CSIBRIDGE_MODEL", "sap2000_frame.json")
         Models.Edit(bridgeFile, "Selected", {New With {.Type = 2, .Name = "5"}, New With {.Type = 5, .Name = "2"}})
+        ' The selected frame's section becomes a cold-formed angle, named by its own thickness.
+        Models.Edit(bridgeFile, "FrameSections", New Dictionary(Of String, Object) From {{"W310", New With {.Type = 20, .Material = "A992", .Values = New With {.T3 = 100, .Thickness = 6}}}})
         Models.Copy("TEKLA_MODEL", "tekla_empty.json")
         Dim window As Form_CSi_BRIDGE = OpenBridgeToTekla()
         window.ChBx_All_ALL2.Checked = True
         EtabsToTeklaTests.Export(window.BT_EXPORT_MAIN)
-        Assert.Equal({"BEAM WI310-5.8-9.7*165-9.7*165 A992 (0,5000,0)-(6000,5000,3000)"},
+        Assert.Equal({"BEAM L100*100*6 A992 (0,5000,0)-(6000,5000,3000)"},
                      EtabsToTeklaTests.Objects(Of Beam)(ModelObject.ModelObjectEnum.BEAM).Select(AddressOf EtabsToTeklaTests.Describe))
         Assert.Equal({"250.00"}, EtabsToTeklaTests.Objects(Of ContourPlate)(ModelObject.ModelObjectEnum.CONTOURPLATE).Select(Function(p) p.Profile.ProfileString))
     End Sub

@@ -20,7 +20,8 @@ namespace Main_clases.Tests
             Assert.Equal(2.0, Units.ConvertInternalUnits(area, 2000000.0), 9);
             var pressure = new Unit("Force/Area", Units.ULenght.cm, Units.UForce.KN, Units.UTypes.FdL, 2);
             double shown = Units.ConvertShowUnits(pressure, 5.0, -1);
-            Assert.Equal(5.0 * 0.10036113501928147 / 10000, shown, 12);
+            Assert.Equal(5.0 * 9.9640164472819 / 10000, shown, 12);
+            Assert.Equal(9964.016, Units.ConvertShowUnits(new Unit("Force", Units.UForce.N, 1), 1.0));
             Assert.Equal(5.0, Units.ConvertInternalUnits(pressure, shown), 9);
             Assert.Equal(12.0, Units.ConvertShowUnits(new Unit("Length", Units.ULenght.In, 1), 0.3048), 9);
             Assert.Equal(Math.PI, Units.ConvertShowUnits(new Unit("Angle", Units.UAngle.R, 1), 180.0, -1), 12);

@@ -592,7 +592,7 @@ infoName.TW + infoName.DistBack2Back) & "-" & infoName.TF & "-" & infoName.T2
                     Select Case callresultlocal
 
                         Case 0
-                            ProfileString_Dyn = "" & "L" & InfoX.T3 & "*" & InfoX.T3 & "*" & InfoX.TF
+                            ProfileString_Dyn = "" & "L" & InfoX.T3 & "*" & InfoX.T3 & "*" & InfoX.Thickness
 
                         Case Else
 
